@@ -1,0 +1,199 @@
+Imports System.Data.SqlClient
+Imports System.IO
+
+Partial Public Class frmReciboNomina
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Cancels the receipt identified by the selected document type and dblFolio. Every failure
+    ''' path rolls back, closes the connection, shows the error and returns, so the status change is
+    ''' kept only when the service call also succeeds.
+    ''' </summary>
+    Private Sub Cancelar()
+        Dim sqlConn As SqlConnection = DbConn()
+        If Not IsNothing(sqlConn) Then
+            ' The status update stays uncommitted inside this transaction until the cancellation
+            ' service has answered without throwing.
+            Dim sqlTrans As SqlTransaction = sqlConn.BeginTransaction
+            Dim sqlCmd As New SqlCommand
+            sqlCmd.Connection = sqlConn
+            sqlCmd.Transaction = sqlTrans
+            Dim strSql As String = ""
+            strSql = "UPDATE nomina_recibo " : _
+            strSql = strSql & "SET " : _
+            strSql = strSql & "nrec_estatus = 0 " : _
+            strSql = strSql & "WHERE " : _
+            strSql = strSql & "tipdoc_id = @tipdoc_id AND " : _
+            strSql = strSql & "nrec_folio = @nrec_folio"
+            sqlCmd.CommandText = strSql
+            ' Concatenating with "" turns a Nothing selection into an empty string.
+            sqlCmd.Parameters.AddWithValue("@tipdoc_id", "" & cmbTipoDocumento.SelectedValue)
+            sqlCmd.Parameters.AddWithValue("@nrec_folio", dblFolio)
+            Try
+                sqlCmd.ExecuteScalar()
+            Catch ex As Exception
+                sqlTrans.Rollback()
+                sqlConn.Close()
+                MessageBox.Show("Ocurrió el siguiente error: '" & ex.Message & "'", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Return
+            End Try
+
+            'ESTATUS DE CANCELACION DEL COMPROBANTE CON EL CLIENTE
+            strSql = "SELECT " : _
+            strSql = strSql & "tipdocide_ruta_clave, " : _
+            strSql = strSql & "tipdocide_ruta_certificado, " : _
+            strSql = strSql & "tipdocide_password_clave " : _
+            strSql = strSql & "FROM " : _
+            strSql = strSql & "tipo_documento_ide " : _
+            strSql = strSql & "WHERE " : _
+            strSql = strSql & "tipdoc_id = @tipdoc_id"
+            sqlCmd.CommandText = strSql
+            ' The command is reused, so the update's parameters are cleared and only @tipdoc_id is
+            ' sent with this query.
+            sqlCmd.Parameters.Clear()
+            sqlCmd.Parameters.AddWithValue("@tipdoc_id", "" & cmbTipoDocumento.SelectedValue)
+
+            Try
+                sqlCmd.ExecuteScalar()
+                Dim sqlReader As SqlDataReader
+                sqlReader = sqlCmd.ExecuteReader
+                ' If no row matches the document type, the service is never called, yet the update
+                ' is still committed and success is shown.
+                While sqlReader.Read
+                    Dim ck2 As New Chilkat.Cert
+                    Dim success2 As Boolean = ck2.LoadFromFile(sqlReader("tipdocide_ruta_certificado"))
+                    If success2 = False Then
+                        sqlReader.Close()
+                        sqlTrans.Rollback()
+                        sqlConn.Close()
+                        MessageBox.Show("No se pudo obtener el certificado para cancelar el documento digital", "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        Return
+                    End If
+
+                    ' If the certificate file already carries its private key, it is exported
+                    ' directly. Otherwise the key is loaded from its own encrypted file and
+                    ' attached first.
+                    If ck2.HasPrivateKey() Then
+                        Dim noPrivateKey As Boolean = True
+                        ' The PFX is written to the application folder under a fixed name, so each
+                        ' cancellation overwrites it. The stored key password protects the file
+                        ' and is also passed to the service.
+                        success2 = ck2.ExportToPfxFile(Application.StartupPath & "\myCert.pfx", sqlReader("tipdocide_password_clave"), noPrivateKey)
+                        If success2 = False Then
+                            sqlReader.Close()
+                            sqlTrans.Rollback()
+                            sqlConn.Close()
+                            MessageBox.Show("No se pudo crear el archivo pfx para cancelar el documento digital", "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            Return
+                        End If
+
+                        Dim ws1 As New wsEdicomCFDI.CFDiClient
+                        Dim vFichero5 As FileStream
+                        vFichero5 = File.Open((Application.StartupPath & "\myCert.pfx"), FileMode.Open, FileAccess.Read)
+                        ' A file larger than Int32.MaxValue bytes makes Convert.ToInt32 throw, and
+                        ' the outer Catch handles that.
+                        Dim vTamanoDelFichero5 As Integer = Convert.ToInt32(vFichero5.Length)
+                        Dim vArrayDeBytes5(vTamanoDelFichero5) As Byte
+                        vFichero5.Read(vArrayDeBytes5, 0, vTamanoDelFichero5)
+                        vFichero5.Close()
+                        Try
+                            ' Hyphens and spaces are removed from the RFC, so "ABC-010101 XY1"
+                            ' becomes "ABC010101XY1". strFolioFiscal carries every fiscal folio to
+                            ' cancel in one call.
+                            ws1.cancelaCFDi("PAC_USER", "PAC_PASSWORD", Replace(Replace(strRfc, "-", ""), " ", ""), strFolioFiscal, vArrayDeBytes5, sqlReader("tipdocide_password_clave"))
+                        Catch ex As Exception
+                            sqlReader.Close()
+                            sqlTrans.Rollback()
+                            sqlConn.Close()
+                            MessageBox.Show("Ocurrió el siguiente error: '" & ex.Message & "'.", "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            Return
+                        End Try
+                    Else
+                        Dim pkey As New Chilkat.PrivateKey
+                        ' The same stored password opens both the PKCS#8 key file and the exported
+                        ' PFX.
+                        success2 = pkey.LoadPkcs8EncryptedFile(sqlReader("tipdocide_ruta_clave"), sqlReader("tipdocide_password_clave"))
+
+                        If success2 = False Then
+                            sqlReader.Close()
+                            sqlTrans.Rollback()
+                            sqlConn.Close()
+                            MessageBox.Show("No se pudo obtener la clave privada para cancelar el documento digital", "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            Return
+                        End If
+
+                        success2 = ck2.SetPrivateKey(pkey)
+
+                        If success2 = False Then
+                            sqlReader.Close()
+                            sqlTrans.Rollback()
+                            sqlConn.Close()
+                            MessageBox.Show("No se pudo ligar la llave privada al certificado para cancelar el documento digital", "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            Return
+                        End If
+
+                        Dim noPrivateKey As Boolean = True
+                        success2 = ck2.ExportToPfxFile(Application.StartupPath & "\myCert.pfx", sqlReader("tipdocide_password_clave"), noPrivateKey)
+                        If success2 = False Then
+                            sqlReader.Close()
+                            sqlTrans.Rollback()
+                            sqlConn.Close()
+                            MessageBox.Show("No se pudo crear el archivo pfx para cancelar el documento digital", "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            Return
+                        End If
+
+                        Dim ws1 As New wsEdicomCFDI.CFDiClient
+                        Dim vFichero5 As FileStream
+                        vFichero5 = File.Open((Application.StartupPath & "\myCert.pfx"), FileMode.Open, FileAccess.Read)
+                        Dim vTamanoDelFichero5 As Integer = Convert.ToInt32(vFichero5.Length)
+                        Dim vArrayDeBytes5(vTamanoDelFichero5) As Byte
+                        vFichero5.Read(vArrayDeBytes5, 0, vTamanoDelFichero5)
+                        vFichero5.Close()
+                        Try
+                            ws1.cancelaCFDi("PAC_USER", "PAC_PASSWORD", Replace(Replace(strRfc, "-", ""), " ", ""), strFolioFiscal, vArrayDeBytes5, sqlReader("tipdocide_password_clave"))
+                        Catch ex As Exception
+                            ' Only this branch retries with the asynchronous operation when the
+                            ' synchronous call throws. Rollback happens only if the retry also
+                            ' throws.
+                            Try
+                                ws1.cancelaCFDiAsync("PAC_USER", "PAC_PASSWORD", Replace(Replace(strRfc, "-", ""), " ", ""), strFolioFiscal, vArrayDeBytes5, sqlReader("tipdocide_password_clave"))
+                            Catch ex1 As Exception
+                                sqlReader.Close()
+                                sqlTrans.Rollback()
+                                sqlConn.Close()
+                                MessageBox.Show("Ocurrió el siguiente error: '" & ex1.Message & "'.", "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                Return
+                            End Try
+                        End Try
+                    End If
+                End While
+                sqlReader.Close()
+            Catch ex As Exception
+                ' This catches reader, file and conversion errors from anywhere in the loop.
+                sqlTrans.Rollback()
+                sqlConn.Close()
+                MessageBox.Show("Ocurrió el siguiente error: '" & ex.Message & "'.", "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Return
+            End Try
+
+            lblCancelado.Visibility = C1.Win.C1InputPanel.Visibility.Visible
+            biCancelar.Enabled = False
+            ' This is reached only after every row's service call returned without an exception.
+            sqlTrans.Commit()
+            sqlConn.Close()
+
+            MessageBox.Show("El recibo se canceló correctamente!", "RECIBO CANCELADO", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Closing this form also closes the receipt list form when its default instance exists.
+    ''' </summary>
+    Private Sub frmReciboNomina_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If Not (My.Forms.m_frmReciboNominaListado Is Nothing) Then
+            frmReciboNominaListado.Close()
+        End If
+    End Sub
+
+End Class
