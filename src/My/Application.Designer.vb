@@ -16,5 +16,14 @@ Namespace My
         Protected Overrides Sub OnCreateMainForm()
             Me.MainForm = Global.ZenlaLix.mdiZenlaLix
         End Sub
+
+        ' A cancelled login ends the program from mdiZenlaLix_Load (Application.Exit); Mono then
+        ' still tries to show the disposed main form.
+        Protected Overrides Sub OnRun()
+            Try
+                MyBase.OnRun()
+            Catch ex As ObjectDisposedException
+            End Try
+        End Sub
     End Class
 End Namespace

@@ -1,0 +1,56 @@
+Imports System.Reflection
+
+''' <summary>
+''' Drives the program's screens as a user does: answers its message boxes by clicking the button
+''' with the given text, after reading their text, and lets the screen process its messages.
+''' </summary>
+Module Ui
+    Private Const Campos As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+
+    ''' <summary>
+    ''' Runs the action while answering each message box it raises, in order, with the next of the
+    ''' given button texts ("Yes", "No", "OK"); a box beyond them is answered with its first button.
+    ''' Returns each box as "caption|text".
+    ''' </summary>
+    Function Answering(respuestas As String(), accion As Action) As List(Of String)
+        Dim vistos As New List(Of String)
+        Dim reloj As New Timer With {.Interval = 50}
+        AddHandler reloj.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
+                        vistos.Add(f.Text & "|" & CStr(f.GetType().GetField("msgbox_text", Campos).GetValue(f)))
+                        Dim botones As Button() = f.GetType().GetField("buttons", Campos).GetValue(f)
+                        Dim boton = botones.First(Function(b) b IsNot Nothing)
+                        If vistos.Count <= respuestas.Length Then
+                            boton = botones.First(Function(b) b IsNot Nothing AndAlso b.Text = respuestas(vistos.Count - 1))
+                        End If
+                        boton.PerformClick()
+                    End If
+                Next
+            End Sub
+        reloj.Start()
+        Try
+            accion()
+            Pump(100)
+        Finally
+            reloj.Stop()
+            reloj.Dispose()
+        End Try
+        Return vistos
+    End Function
+
+    ''' <summary>Lets the screens process their pending messages for the given milliseconds.</summary>
+    Sub Pump(ms As Integer)
+        Dim fin = Now.AddMilliseconds(ms)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop While Now < fin
+    End Sub
+
+    ''' <summary>Calls a protected On... method of a control, as the control does for a user's action.</summary>
+    Sub Raise(control As Object, metodo As String, e As EventArgs)
+        control.GetType().GetMethod(metodo, Campos Or BindingFlags.Public).Invoke(control, {e})
+    End Sub
+End Module
