@@ -163,6 +163,17 @@ Namespace C1.Win.C1InputPanel
         Inherits MaskedTextBox
         Implements IInputItem
         Public Property Break As BreakType = BreakType.Row Implements IInputItem.Break
+
+        ' The text with its literals up to the last character typed ("" when nothing is), as
+        ' Windows Forms gives it; Mono's MaskedTextBox pads it with the mask's literals.
+        Public Overrides Property Text As String
+            Get
+                Return Strings.Left(MyBase.Text, MaskedTextProvider.LastAssignedPosition + 1)
+            End Get
+            Set(value As String)
+                MyBase.Text = value
+            End Set
+        End Property
     End Class
 
     Public Class InputButton
