@@ -76,6 +76,7 @@ Public Class frmReciboNominaListado
                 ' The drop handler reads this field, not the drag data. It is cleared after each
                 ' drop.
                 strFilDrag = tvFil.SelectedNode.Tag
+                bIsMouseDown = False
                 tvFil.DoDragDrop(tvFil.SelectedNode.Tag, DragDropEffects.Copy)
             End If
         End If

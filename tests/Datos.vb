@@ -60,6 +60,14 @@ Module Datos
         modZenlaLix.ObtieneConceptos()
     End Sub
 
+    ''' <summary>A receipt of employee 1 with an earnings line (1000 + 200) and a deduction line (150).</summary>
+    Sub Recibo(folio As Integer, vigente As Boolean, uuid As String, emision As Date)
+        Exec("INSERT INTO nomina_recibo VALUES ('NOM', @p0, @p1, '10:00:00', 1, @p1, @p1, 15, @p2, '1234567890', '', '', '', @p3, '', " &
+             "'admin', '', NULL, NULL, @p4, 0, 0, 100, '')", folio, emision, "Quincena " & folio, uuid, vigente)
+        Exec("INSERT INTO nomina_recibo_desglose VALUES ('NOM', @p0, 1, '001', '', 'Sueldo', 1000, 200, 1200)", folio)
+        Exec("INSERT INTO nomina_recibo_desglose VALUES ('NOM', @p0, 2, '', '002', 'Impuesto', 150, 0, 1050)", folio)
+    End Sub
+
     Sub Empleado(id As Integer, nombre As String, activo As Boolean)
         Exec("INSERT INTO nomina_empleado VALUES (@p0, @p1, @p2, 'LOAA800101XX1', 'LOAA800101MDFPNN01', 'Pino', '5', '', 'Roma', " &
              "'Cuauhtémoc', '06700', 'México', 'DF', 'México', 'ana@example.com', 2, '12345678901', 'Ventas', '20200106', 52, " &

@@ -49,6 +49,31 @@ Module Ui
         Loop While Now < fin
     End Sub
 
+    ''' <summary>
+    ''' Types a value into a grid cell as the keyboard does: the first key opens the cell's editor
+    ''' (unless BeforeEdit refuses it) and Enter ends the edit. False when no editor opened.
+    ''' </summary>
+    Function Escribe(grid As C1.Win.C1FlexGrid.C1FlexGrid, fila As Integer, col As Integer, texto As String) As Boolean
+        grid.Select(fila, col)
+        Raise(grid, "OnKeyPress", New KeyPressEventArgs(texto(0)))
+        Dim editor = grid.Controls.OfType(Of TextBox)().FirstOrDefault(Function(c) c.Visible)
+        If editor Is Nothing Then Return False
+        editor.Text = texto
+        Raise(editor, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Return True
+    End Function
+
+    ''' <summary>Picks a text from a DataMap cell's list (F2 opens it, Enter ends the edit).</summary>
+    Function Elige(grid As C1.Win.C1FlexGrid.C1FlexGrid, fila As Integer, col As Integer, texto As String) As Boolean
+        grid.Select(fila, col)
+        Raise(grid, "OnKeyDown", New KeyEventArgs(Keys.F2))
+        Dim lista = grid.Controls.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.Visible)
+        If lista Is Nothing Then Return False
+        lista.SelectedIndex = lista.Items.IndexOf(texto)
+        Raise(lista, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Return True
+    End Function
+
     ''' <summary>Calls a protected On... method of a control, as the control does for a user's action.</summary>
     Sub Raise(control As Object, metodo As String, e As EventArgs)
         control.GetType().GetMethod(metodo, Campos Or BindingFlags.Public).Invoke(control, {e})

@@ -5,5 +5,5 @@ set -e
 cd "$(dirname "$0")"
 dotnet build ZenlaLix.Tests.vbproj -nologo -v q
 export MONO_IOMAP=all LANG=en_US.UTF-8
-exec mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
+exec mono bin/Debug/xunit.console.exe \
     bin/Debug/ZenlaLix.Tests.dll -parallel none -noshadow -xml bin/Debug/results.xml "$@"
