@@ -300,7 +300,7 @@ Partial Public Class frmReciboNomina
                 Dim Fecha As String = Format(dtFechaCaptura.Value, "yyyy-MM-dd")
                 Dim CFD_certificadosat As String = ""
                 CFD_metodoDePago = "TRANSFERENCIA"
-                CFD_numCtaPago = Mid(txtCuenta.Text, txtCuenta.Text.Length - 4, 4)
+                CFD_numCtaPago = Mid(txtCuenta.Text, txtCuenta.Text.Length - 3, 4)
                 CFD_LugarExpedicion = "MEXICO, DF"
                 CFD_Moneda = "MXN"
                 CFD_TipoCambio = "1.0000"
@@ -1111,7 +1111,7 @@ Partial Public Class frmReciboNomina
                         Sql &= "doc_folio = " & dblFolio
                         Cmd.CommandText = (Sql)
                         Try
-                            Cmd.CommandText = (Sql)
+                            Cmd.ExecuteScalar()
                         Catch ex As Exception
                             Trans.Rollback()
                             Cnn.Close()

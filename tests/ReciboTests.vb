@@ -98,6 +98,9 @@ Public Class ReciboTests
     <Fact>
     Sub GuardaYTimbra()
         Dim frm = Abre()
+        ' Printed, as the document type says; a QR row left for the folio is replaced.
+        Datos.Exec("UPDATE tipo_documento SET tipdoc_imprime_digital = 1")
+        Datos.Exec("INSERT INTO documento_codigo_bd VALUES ('1', 'NOM', 1, NULL)")
         Captura(frm)
         Chilkat.Zip.UnlockedForTests = True
         Dim avisos As List(Of String)
@@ -118,7 +121,9 @@ Public Class ReciboTests
         Assert.Equal(2, Datos.Scalar("SELECT tipdoc_folio FROM tipo_documento WHERE tipdoc_id = 'NOM'"))
         Dim qr As Byte() = Datos.Scalar("SELECT doccbd_imagen FROM documento_codigo_bd WHERE doc_folio = 1")
         Assert.Equal(&H89, qr(0))
-        Assert.Contains("UUID=""" & uuid & """", File.ReadAllText(Datos.Salida & "XML/Ana López/SIGN_1.xml"))
+        Dim xml = File.ReadAllText(Datos.Salida & "XML/Ana López/SIGN_1.xml")
+        Assert.Contains("UUID=""" & uuid & """", xml)
+        Assert.Contains("NumCtaPago=""7891""", xml)
         Assert.StartsWith("%PDF", File.ReadAllText(Datos.Salida & "PDF/Ana López/1.pdf"))
         frm.Close()
     End Sub
