@@ -11,11 +11,6 @@ Public Class EmpleadosTests
         Return frm
     End Function
 
-    ' A click on a cell of the grid, as the mouse gives it.
-    Friend Shared Sub Clic(grid As Control, fila As Integer, x As Integer)
-        Ui.Raise(grid, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, x, fila * 20 + 5, 0))
-    End Sub
-
     Private Function Guarda(frm As frmEmpleados, ParamArray respuestas As String()) As List(Of String)
         Return Ui.Answering(respuestas, Sub() frm.biEmpSave.PerformClick())
     End Function
@@ -26,7 +21,7 @@ Public Class EmpleadosTests
         Assert.Equal(3, frm.fgEmp.Rows.Count)
         Assert.Equal("Ana López", frm.fgEmp.GetData(1, 0))
         Assert.Equal("Ana López", frm.txtNombre.Text)
-        Clic(frm.fgEmp, 2, 5)
+        Ui.Clic(frm.fgEmp, 2, 5)
         Assert.Equal("Beto Ruiz", frm.txtNombre.Text)
         Assert.Equal("Sueldos y salarios", frm.cmbRegimen.Text)
         Assert.Equal("Quincenal", frm.cmbPeriodicidadPago.Text)

@@ -64,8 +64,8 @@ Public Class ListadoTests
 
         ' Two clicks on the Folio header sort it descending.
         Dim folio = TextRenderer.MeasureText("Recibo de nómina", lista.fgListado.Font).Width + 44
-        EmpleadosTests.Clic(lista.fgListado, 0, folio)
-        EmpleadosTests.Clic(lista.fgListado, 0, folio)
+        Ui.Clic(lista.fgListado, 0, folio)
+        Ui.Clic(lista.fgListado, 0, folio)
         Assert.Equal({2, 1}, Folios(lista))
         Assert.Equal({True, False}, {1, 2}.Select(Function(i) Cancelado(lista, i)))
 
@@ -114,7 +114,7 @@ Public Class ListadoTests
         Dim recibo As frmReciboNomina = Nothing
         Dim lista = Abre(recibo)
         Filtra(lista)
-        EmpleadosTests.Clic(lista.fgListado, 2, 40)
+        Ui.Clic(lista.fgListado, 2, 40)
         Ui.Raise(lista.fgListado, "OnDoubleClick", EventArgs.Empty)
         Assert.Equal(0, lista.Opacity)
         Assert.Equal("2", recibo.txtFolio.Text)

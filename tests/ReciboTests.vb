@@ -31,6 +31,16 @@ Public Class ReciboTests
         Return Ui.Answering(respuestas, Sub() frm.biGuardar.PerformClick())
     End Function
 
+    ' Saves with Chilkat unlocked by the test's own switch, so the receipt goes to the PAC.
+    Private Shared Function GuardaDesbloqueado(frm As frmReciboNomina, ParamArray respuestas As String()) As List(Of String)
+        Chilkat.Zip.UnlockedForTests = True
+        Try
+            Return Guarda(frm, respuestas)
+        Finally
+            Chilkat.Zip.UnlockedForTests = False
+        End Try
+    End Function
+
     <Fact>
     Sub CapturaDeUnReciboNuevo()
         Dim frm = Abre()
@@ -102,13 +112,7 @@ Public Class ReciboTests
         Datos.Exec("UPDATE tipo_documento SET tipdoc_imprime_digital = 1")
         Datos.Exec("INSERT INTO documento_codigo_bd VALUES ('1', 'NOM', 1, NULL)")
         Captura(frm)
-        Chilkat.Zip.UnlockedForTests = True
-        Dim avisos As List(Of String)
-        Try
-            avisos = Guarda(frm, "Yes")
-        Finally
-            Chilkat.Zip.UnlockedForTests = False
-        End Try
+        Dim avisos = GuardaDesbloqueado(frm, "Yes")
         Assert.Equal({"Guardar Información|Está seguro que quiere guardar la información",
                       "Recibo Generado|El recibo se generó correctamente"}, avisos)
         Assert.Equal("1", frm.txtFolio.Text)
@@ -141,13 +145,7 @@ Public Class ReciboTests
         Assert.Equal(0, Datos.Scalar("SELECT COUNT(*) FROM nomina_recibo"))
         ' The PAC refuses a receipt without noCertificado: its error is shown, nothing is kept.
         Datos.Exec("UPDATE tipo_documento_ide SET tipdocide_nocertificado = ''")
-        Chilkat.Zip.UnlockedForTests = True
-        Dim avisos As List(Of String)
-        Try
-            avisos = Guarda(frm, "Yes", "OK")
-        Finally
-            Chilkat.Zip.UnlockedForTests = False
-        End Try
+        Dim avisos = GuardaDesbloqueado(frm, "Yes", "OK")
         Assert.StartsWith("Error|Ocurrió el siguiente error: '", avisos(1))
         Assert.Contains("noCertificado", avisos(1))
         Assert.Equal(0, Datos.Scalar("SELECT COUNT(*) FROM nomina_recibo"))

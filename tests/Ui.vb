@@ -49,6 +49,11 @@ Module Ui
         Loop While Now < fin
     End Sub
 
+    ' A click on a cell of a grid (rows of 20 pixels, the first shown on top), as the mouse gives it.
+    Sub Clic(grid As Control, fila As Integer, x As Integer)
+        Raise(grid, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, x, fila * 20 + 5, 0))
+    End Sub
+
     ''' <summary>
     ''' Types a value into a grid cell as the keyboard does: the first key opens the cell's editor
     ''' (unless BeforeEdit refuses it) and Enter ends the edit. False when no editor opened.
