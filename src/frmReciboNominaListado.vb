@@ -68,6 +68,7 @@ Public Class frmReciboNominaListado
 
     'Arrastrar y Soltar
     Private Sub tvFil_MouseDown(sender As Object, e As MouseEventArgs) Handles tvFil.MouseDown
+        tvFil.SelectedNode = tvFil.GetNodeAt(e.Location)
         bIsMouseDown = True
     End Sub
     Private Sub tvFil_MouseMove(sender As Object, e As MouseEventArgs) Handles tvFil.MouseMove
@@ -443,9 +444,10 @@ Public Class frmReciboNominaListado
             ' receipt and True to clone it.
             Me.frmVentanaRecibo.NuevaCaptura()
             Me.frmVentanaRecibo.ObtieneRecibo(Me.fgListado.GetData(Me.fgListado.Row, 0), Me.fgListado.GetData(Me.fgListado.Row, 1), False)
-            ' The form is hidden with Opacity instead of being closed, so the conditions and
-            ' results are kept.
+            ' The form is hidden instead of being closed, so the conditions and results are kept;
+            ' Buscar shows it again.
             Me.Opacity = 0
+            Me.Hide()
         End If
     End Sub
     Private Sub biClonar_Click(sender As Object, e As EventArgs) Handles biClonar.Click
@@ -453,6 +455,7 @@ Public Class frmReciboNominaListado
             Me.frmVentanaRecibo.NuevaCaptura()
             Me.frmVentanaRecibo.ObtieneRecibo(Me.fgListado.GetData(Me.fgListado.Row, 0), Me.fgListado.GetData(Me.fgListado.Row, 1), True)
             Me.Opacity = 0
+            Me.Hide()
         End If
     End Sub
 

@@ -14,10 +14,11 @@ Public Class ListadoTests
         Return ZenlaLix.My.MyProject.Forms.frmReciboNominaListado
     End Function
 
-    ' Drags a field of the tree onto the conditions with the mouse, as a user does.
+    ' Drags a field of the tree, not selected before, onto the conditions in one press-move-release
+    ' of the mouse, as a user does.
     Private Sub Arrastra(lista As frmReciboNominaListado, campo As String)
         Dim nodo = lista.tvFil.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = campo)
-        lista.tvFil.SelectedNode = nodo
+        Assert.False(nodo.IsSelected)
         Dim desde = lista.tvFil.PointToScreen(New Drawing.Point(nodo.Bounds.X + 5, nodo.Bounds.Y + nodo.Bounds.Height \ 2))
         Dim hasta = lista.fgCon.PointToScreen(New Drawing.Point(lista.fgCon.Width \ 2, lista.fgCon.Height - 20))
         Dim raton = Process.Start(New ProcessStartInfo("xdotool", String.Format("mousemove {0} {1} mousedown 1 sleep 0.3 mousemove {2} {3} " &
@@ -116,7 +117,7 @@ Public Class ListadoTests
         Filtra(lista)
         Ui.Clic(lista.fgListado, 2, 40)
         Ui.Raise(lista.fgListado, "OnDoubleClick", EventArgs.Empty)
-        Assert.Equal(0, lista.Opacity)
+        Assert.False(lista.Visible)
         Assert.Equal("2", recibo.txtFolio.Text)
         Assert.Equal("Quincena 2", recibo.txtConcepto.Text)
         Assert.Equal(C1.Win.C1InputPanel.Visibility.Visible, recibo.lblCancelado.Visibility)
@@ -126,8 +127,14 @@ Public Class ListadoTests
         Assert.Equal(3, recibo.fgDes.Rows.Count)
         Assert.Equal("$1,050.00", recibo.txtTotalPagar.Text)
 
+        recibo.biBuscar.PerformClick()
+        Ui.Pump(300)
+        Assert.True(lista.Visible)
+        Assert.Equal(3, lista.fgCon.Rows.Count)
+        Assert.Equal({1, 2}, Folios(lista))
         lista.fgListado.Select(1, 0)
         lista.biClonar.PerformClick()
+        Assert.False(lista.Visible)
         Assert.Equal("", recibo.txtFolio.Text)
         Assert.Equal("", recibo.txtConcepto.Text)
         Assert.True(recibo.ipDatosGenerales.Enabled)
