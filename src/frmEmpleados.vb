@@ -523,8 +523,9 @@ Public Class frmEmpleados
             If intEmpId = 0 Then
 
                 ' ISNULL gives 1 for an empty table. Otherwise the result is the highest id plus
-                ' one, so ids 1, 2 and 5 yield 6.
-                strSQL = "SELECT ISNULL(MAX(nemp_id),0) + 1 FROM nomina_empleado "
+                ' one, so ids 1, 2 and 5 yield 6. The locks are held until the transaction ends, so
+                ' a second user saving at the same time waits and then takes the next id.
+                strSQL = "SELECT ISNULL(MAX(nemp_id),0) + 1 FROM nomina_empleado WITH (UPDLOCK, HOLDLOCK) "
 
                 Command.CommandText = strSQL
 

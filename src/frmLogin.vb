@@ -181,7 +181,12 @@ Public Class frmLogin
         Dim strKey As String = ""
         Dim strReg As String = "ANTBOF"
 
-        dv = cmbRazonSocial.SelectedValue
+        dv = cmbRazonSocial.SelectedItem
+        If dv Is Nothing Then
+            MessageBox.Show("Falta especificar la Razón Social.", "FALTA INFORMACION", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            cmbRazonSocial.Focus()
+            Exit Sub
+        End If
         intIdRazonSocial = dv(0)
         strRazonSocial = cmbRazonSocial.Text
 

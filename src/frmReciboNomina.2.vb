@@ -45,12 +45,13 @@ Partial Public Class frmReciboNomina
     ''' The display text comes from CuentasBancarias as "name(clabe)". The account is the text after
     ''' the first "(" with the last character dropped. For "BANCO(012345)", InStr gives 6, Mid from
     ''' 7 gives "012345)", and trimming leaves "012345". With no "(", InStr returns 0, so the whole
-    ''' text is kept minus its last character.
+    ''' text is kept minus its last character. An account whose name or CLABE is NULL reads as an
+    ''' empty text and leaves the account empty.
     ''' </summary>
     Private Sub cmbBanco_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbBanco.SelectedIndexChanged
         If cmbBanco.SelectedValue IsNot Nothing Then
             Dim Cuenta As String = Mid(cmbBanco.Text, InStr(cmbBanco.Text, "(") + 1)
-            Cuenta = Mid(Cuenta, 1, Cuenta.Length - 1)
+            If Cuenta.Length > 0 Then Cuenta = Mid(Cuenta, 1, Cuenta.Length - 1)
             txtCuenta.Text = Cuenta
         End If
     End Sub

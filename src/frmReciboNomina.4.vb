@@ -33,6 +33,10 @@ Partial Public Class frmReciboNomina
             MessageBox.Show("Necesita capturar al menos un movimiento.", "Falta Información", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
+        ' A tax left without an amount counts as 0, in the receipt's row and in its XML alike.
+        If IsNumeric(txtIvaTrasladado.Text) = False Then txtIvaTrasladado.Text = "0"
+        If IsNumeric(txtIvaRetenido.Text) = False Then txtIvaRetenido.Text = "0"
+        If IsNumeric(txtIsrRetenido.Text) = False Then txtIsrRetenido.Text = "0"
         Dim Cnn As SqlConnection = DbConn()
         If Cnn IsNot Nothing Then
             Dim Trans As SqlTransaction
@@ -300,7 +304,7 @@ Partial Public Class frmReciboNomina
                 Dim Fecha As String = Format(dtFechaCaptura.Value, "yyyy-MM-dd")
                 Dim CFD_certificadosat As String = ""
                 CFD_metodoDePago = "TRANSFERENCIA"
-                CFD_numCtaPago = Mid(txtCuenta.Text, txtCuenta.Text.Length - 3, 4)
+                CFD_numCtaPago = Strings.Right(txtCuenta.Text, 4)
                 CFD_LugarExpedicion = "MEXICO, DF"
                 CFD_Moneda = "MXN"
                 CFD_TipoCambio = "1.0000"
@@ -980,7 +984,7 @@ Partial Public Class frmReciboNomina
                 Dim strSelloDigital As String = GeneraSelloDigital(cadenaoriginal, CFD_Ruta_Clave, CFD_Pass_Clave)
                 If strSelloDigital.Length = 0 Then
                     RdrAux.Close()
-                    Writer.Flush()
+                    If Writer.WriteState <> WriteState.Closed Then Writer.Flush()
                     Writer.Close()
                     Trans.Rollback()
                     Cnn.Close()
@@ -1021,7 +1025,7 @@ Partial Public Class frmReciboNomina
                     End If
                     Dim zipStream As FileStream = File.Open(Application.StartupPath & "\TempXML\" & CType(dblFolio, String) & ".zip", FileMode.Open, FileAccess.Read)
                     Dim fileLength As Integer = Convert.ToInt32(zipStream.Length)
-                    Dim fileContent(fileLength) As Byte
+                    Dim fileContent(fileLength - 1) As Byte
                     zipStream.Read(fileContent, 0, fileLength)
                     zipStream.Close()
                     Try
@@ -1129,7 +1133,7 @@ Partial Public Class frmReciboNomina
                         Try
                             Cmd.ExecuteScalar()
                             Dim fInfo As System.IO.FileInfo = New System.IO.FileInfo(Application.StartupPath & "\TempXML\QRCode.png")
-                            Dim imgLogo(Convert.ToInt32(fInfo.Length)) As Byte
+                            Dim imgLogo(Convert.ToInt32(fInfo.Length) - 1) As Byte
                             Dim fStream As System.IO.FileStream = New System.IO.FileStream(Application.StartupPath & "\TempXML\QRCode.png", System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read)
                             Dim bytesLeidos As Integer = fStream.Read(imgLogo, 0, Convert.ToInt32(fInfo.Length))
                             fStream.Close()
@@ -1174,7 +1178,7 @@ Partial Public Class frmReciboNomina
                             strSQLDocu = Replace(strSQLDocu, "[tipdocid]", "'" & cmbTipoDocumento.SelectedValue & "'")
                             strSQLDocu = Replace(strSQLDocu, "[docfolio]", CStr(dblFolio))
                         End If
-                        rpt.DataSource.ConnectionString = "Provider=SQLOLEDB.1;Password=DB_PASSWORD;Persist Security Info=True;User ID=ant;Initial Catalog=ant;Data Source=" & strServidor
+                        rpt.DataSource.ConnectionString = ConfigurationManager.ConnectionStrings("reporte").ConnectionString & ";Data Source=" & strServidor
                         rpt.DataSource.RecordSource = strSQLDocu
                         rpt.DataSource.ParentReport.Layout.MarginBottom = 0
                         rpt.DataSource.ParentReport.Layout.MarginTop = 0

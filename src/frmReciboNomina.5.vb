@@ -53,9 +53,9 @@ Partial Public Class frmReciboNomina
             sqlCmd.Parameters.Clear()
             sqlCmd.Parameters.AddWithValue("@tipdoc_id", "" & cmbTipoDocumento.SelectedValue)
 
+            Dim sqlReader As SqlDataReader = Nothing
             Try
                 sqlCmd.ExecuteScalar()
-                Dim sqlReader As SqlDataReader
                 sqlReader = sqlCmd.ExecuteReader
                 ' If no row matches the document type, the service is never called, yet the update
                 ' is still committed and success is shown.
@@ -93,7 +93,7 @@ Partial Public Class frmReciboNomina
                         ' A file larger than Int32.MaxValue bytes makes Convert.ToInt32 throw, and
                         ' the outer Catch handles that.
                         Dim vTamanoDelFichero5 As Integer = Convert.ToInt32(vFichero5.Length)
-                        Dim vArrayDeBytes5(vTamanoDelFichero5) As Byte
+                        Dim vArrayDeBytes5(vTamanoDelFichero5 - 1) As Byte
                         vFichero5.Read(vArrayDeBytes5, 0, vTamanoDelFichero5)
                         vFichero5.Close()
                         Try
@@ -146,17 +146,17 @@ Partial Public Class frmReciboNomina
                         Dim vFichero5 As FileStream
                         vFichero5 = File.Open((Application.StartupPath & "\myCert.pfx"), FileMode.Open, FileAccess.Read)
                         Dim vTamanoDelFichero5 As Integer = Convert.ToInt32(vFichero5.Length)
-                        Dim vArrayDeBytes5(vTamanoDelFichero5) As Byte
+                        Dim vArrayDeBytes5(vTamanoDelFichero5 - 1) As Byte
                         vFichero5.Read(vArrayDeBytes5, 0, vTamanoDelFichero5)
                         vFichero5.Close()
                         Try
                             ws1.cancelaCFDi("PAC_USER", "PAC_PASSWORD", Replace(Replace(strRfc, "-", ""), " ", ""), strFolioFiscal, vArrayDeBytes5, sqlReader("tipdocide_password_clave"))
                         Catch ex As Exception
                             ' Only this branch retries with the asynchronous operation when the
-                            ' synchronous call throws. Rollback happens only if the retry also
-                            ' throws.
+                            ' synchronous call throws. The retry is waited for, and rollback
+                            ' happens only if it also fails.
                             Try
-                                ws1.cancelaCFDiAsync("PAC_USER", "PAC_PASSWORD", Replace(Replace(strRfc, "-", ""), " ", ""), strFolioFiscal, vArrayDeBytes5, sqlReader("tipdocide_password_clave"))
+                                ws1.cancelaCFDiAsync("PAC_USER", "PAC_PASSWORD", Replace(Replace(strRfc, "-", ""), " ", ""), strFolioFiscal, vArrayDeBytes5, sqlReader("tipdocide_password_clave")).GetAwaiter().GetResult()
                             Catch ex1 As Exception
                                 sqlReader.Close()
                                 sqlTrans.Rollback()
@@ -169,7 +169,9 @@ Partial Public Class frmReciboNomina
                 End While
                 sqlReader.Close()
             Catch ex As Exception
-                ' This catches reader, file and conversion errors from anywhere in the loop.
+                ' This catches reader, file and conversion errors from anywhere in the loop. The
+                ' reader is closed first: a transaction cannot roll back while it is open.
+                If sqlReader IsNot Nothing Then sqlReader.Close()
                 sqlTrans.Rollback()
                 sqlConn.Close()
                 MessageBox.Show("Ocurrió el siguiente error: '" & ex.Message & "'.", "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Error)

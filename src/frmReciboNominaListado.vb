@@ -59,7 +59,7 @@ Public Class frmReciboNominaListado
                 End While
                 Rs.Close()
             Catch ex As Exception
-
+                MessageBox.Show("Ocurrió el siguiente error: '" & ex.Message & "'", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
 
             SQLDb.Close()
@@ -336,7 +336,7 @@ Public Class frmReciboNominaListado
             For k = 1 To Me.fgCon.Rows.Count - 1
                 Select Case Me.fgCon.GetData(k, 4)
                     Case "DBL", "INT", "DEC"
-                        sSQL &= "AND " & Me.fgCon.GetData(k, 3) & Me.fgCon.GetData(k, 1) & "@v" & k & " "
+                        sSQL &= "AND " & Me.fgCon.GetData(k, 3) & " " & Me.fgCon.GetData(k, 1) & " @v" & k & " "
                         Cmd.Parameters.AddWithValue("@v" & k, Me.fgCon.GetData(k, 2))
                     Case "STR"
                         If Me.fgCon.GetData(k, 1) = "LIKE" Then
@@ -351,14 +351,14 @@ Public Class frmReciboNominaListado
                         ' Boolean conditions are written into the SQL as the literal 1 or 0
                         ' instead of as a parameter.
                         If Me.fgCon.GetData(k, 2) = True Then
-                            sSQL &= "AND " & Me.fgCon.GetData(k, 3) & Me.fgCon.GetData(k, 1) & "1 "
+                            sSQL &= "AND " & Me.fgCon.GetData(k, 3) & " " & Me.fgCon.GetData(k, 1) & " 1 "
                         Else
-                            sSQL &= "AND " & Me.fgCon.GetData(k, 3) & Me.fgCon.GetData(k, 1) & "0 "
+                            sSQL &= "AND " & Me.fgCon.GetData(k, 3) & " " & Me.fgCon.GetData(k, 1) & " 0 "
                         End If
                     Case "DTT"
                         ' A date is written as a yyyyMMdd literal, which SQL Server reads the same
                         ' under any language setting. The time part is dropped.
-                        sSQL &= "AND " & Me.fgCon.GetData(k, 3) & Me.fgCon.GetData(k, 1) & "'" & Format(Me.fgCon.GetData(k, 2), "yyyyMMdd") & "' "
+                        sSQL &= "AND " & Me.fgCon.GetData(k, 3) & " " & Me.fgCon.GetData(k, 1) & " '" & Format(Me.fgCon.GetData(k, 2), "yyyyMMdd") & "' "
                 End Select
             Next k
 

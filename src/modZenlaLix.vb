@@ -15,8 +15,8 @@ Module modZenlaLix
         If Len(strServidor) <> 0 Then
 
             Dim dbVenta As New SqlConnection("data source=" & _
-                                               strServidor & _
-                                               ";initial catalog=ant;password=<password>;persist security info=True;user id=ant;packet size=4096")
+                                               strServidor & ";" & _
+                                               ConfigurationManager.ConnectionStrings("ant").ConnectionString)
             Try
                 dbVenta.Open()
             Catch objError As SqlException
@@ -41,8 +41,7 @@ Module modZenlaLix
     ''' Unlike DbConn, a failed open returns Nothing without any message.
     ''' </summary>
     Function DbTech() As SqlConnection
-        Dim dbVenta As New SqlConnection("data source=sqlhost.example,14330" & _
-                                               ";initial catalog=techdb;password=<password>;persist security info=True;user id=<user>;packet size=4096")
+        Dim dbVenta As New SqlConnection(ConfigurationManager.ConnectionStrings("techdb").ConnectionString)
         Try
             dbVenta.Open()
         Catch objError As SqlException
@@ -80,7 +79,7 @@ Module modZenlaLix
                 rsDatos.Close()
 
             Catch ex As Exception
-
+                MessageBox.Show("Ocurrió el siguiente error: '" & ex.Message & "'", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
             ' Runs whether or not the query succeeded.
             dbVenta.Close()

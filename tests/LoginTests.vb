@@ -46,12 +46,13 @@ Public Class LoginTests
     <Fact>
     Sub Mensajes()
         Dim frm = Abre()
-        Licenciada(frm)
         Dim intento = Function(usr As String, pwd As String)
                           frm.txtUsr.Text = usr
                           frm.txtPwd.Text = pwd
                           Return Ui.Answering({"OK"}, Sub() frm.btnLogin.PerformClick())
                       End Function
+        Assert.Equal({"FALTA INFORMACION|Falta especificar la Razón Social."}, intento("admin", "secreto"))
+        Licenciada(frm)
         Assert.Equal({"FALTA INFORMACION|Falta especificar el Usuario."}, intento(" ", "secreto"))
         Assert.Equal({"FALTA INFORMACION|Falta especificar el Password."}, intento("admin", ""))
         Assert.Equal({"DATOS INCORRECTOS|El usuario o password son incorrectos."}, intento("admin", "otra"))

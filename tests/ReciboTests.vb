@@ -73,6 +73,13 @@ Public Class ReciboTests
         frm.biDesDel.PerformClick()
         Assert.Equal(2, frm.fgDes.Rows.Count)
         Assert.Equal("$1,000.00", frm.txtTotalPagar.Text)
+
+        ' An account without a CLABE reads as an empty text: the account is left empty.
+        Datos.Exec("INSERT INTO cuenta_bancaria VALUES ('555', '014', 'OTRO', NULL)")
+        frm.biNuevo.PerformClick()
+        frm.cmbBanco.SelectedValue = "012-1234567890"
+        frm.cmbBanco.SelectedValue = "014-555"
+        Assert.Equal("", frm.txtCuenta.Text)
         frm.Close()
     End Sub
 
@@ -150,6 +157,22 @@ Public Class ReciboTests
         Assert.Contains("noCertificado", avisos(1))
         Assert.Equal(0, Datos.Scalar("SELECT COUNT(*) FROM nomina_recibo"))
         Assert.Equal(1, Datos.Scalar("SELECT tipdoc_folio FROM tipo_documento WHERE tipdoc_id = 'NOM'"))
+        ' Without the key's password there is no seal: its error is shown.
+        Datos.Exec("UPDATE tipo_documento_ide SET tipdocide_password_clave = 'otra'")
+        Assert.Equal("Error|No se pudo generar el sello digital'", Guarda(frm, "Yes", "OK", "OK").Last())
+        Assert.Equal(0, Datos.Scalar("SELECT COUNT(*) FROM nomina_recibo"))
+        ' An ISR left blank, once accepted, counts as 0 in the XML; an account without a CLABE gives
+        ' no digits of it.
+        Datos.Exec("UPDATE tipo_documento_ide SET tipdocide_password_clave = 'a0123456789'")
+        Datos.Exec("INSERT INTO cuenta_bancaria VALUES ('555', '014', 'OTRO', NULL)")
+        frm.NuevaCaptura()
+        Captura(frm)
+        frm.cmbBanco.SelectedValue = "014-555"
+        frm.txtIsrRetenido.Text = ""
+        Assert.Equal(2, Guarda(frm, "Yes", "Yes").Count)
+        Dim xml = File.ReadAllText(Path.Combine(Application.StartupPath, "TempXML", "1.xml"))
+        Assert.Contains("totalImpuestosRetenidos=""0.00""", xml)
+        Assert.Contains("NumCtaPago=""""", xml)
         frm.Close()
     End Sub
 
@@ -175,6 +198,14 @@ Public Class ReciboTests
         Dim avisos = Ui.Answering({"Yes", "OK"}, Sub() frm.biCancelar.PerformClick())
         Assert.Equal("ERROR|No se pudo obtener la clave privada para cancelar el documento digital", avisos.Last())
         Assert.Equal(True, Datos.Scalar("SELECT nrec_estatus FROM nomina_recibo WHERE nrec_folio = 7"))
+        Assert.True(frm.biCancelar.Enabled)
+        ' The PAC refuses a receipt without its UUID, also when the call is retried.
+        Datos.Exec("UPDATE tipo_documento_ide SET tipdocide_password_clave = 'a0123456789'")
+        Datos.Recibo(8, True, "", Today)
+        frm.ObtieneRecibo("NOM", 8, False)
+        avisos = Ui.Answering({"Yes", "OK"}, Sub() frm.biCancelar.PerformClick())
+        Assert.Equal("ERROR|Ocurrió el siguiente error: 'UUID vacío'.", avisos.Last())
+        Assert.Equal(True, Datos.Scalar("SELECT nrec_estatus FROM nomina_recibo WHERE nrec_folio = 8"))
         Assert.True(frm.biCancelar.Enabled)
         frm.Close()
     End Sub

@@ -78,7 +78,7 @@ CREATE TABLE cuenta_bancaria (
     cc_numero nvarchar(30) NOT NULL PRIMARY KEY,
     cb_clave_banco nvarchar(10) NOT NULL,
     cb_nombre_banco nvarchar(100) NOT NULL,
-    cb_numero_clabe nvarchar(20) NOT NULL
+    cb_numero_clabe nvarchar(20) NULL
 );
 
 CREATE TABLE nomina_tipo_percepcion (

@@ -170,6 +170,9 @@ Namespace SqlServer
                     s = "strftime('%H:%M:%S'," & Tr(c1 + 1, Coma(c1 + 1, e)) & ")" : i = e
                 ElseIf u = "GETDATE" AndAlso Nx(i) = "(" Then
                     s = "datetime('now','localtime')" : i += 2
+                ElseIf u = "WITH" AndAlso Nx(i) = "(" Then
+                    ' a table hint: BEGIN IMMEDIATE already holds the write lock for the whole transaction
+                    s = "" : i = Cierra(i + 1)
                 ElseIf u = "ISNULL" Then
                     s = "IFNULL"
                 ElseIf u = "LEN" Then
