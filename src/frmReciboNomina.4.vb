@@ -835,9 +835,11 @@ Partial Public Class frmReciboNomina
                     Writer.WriteValue(txtCuenta.Text)
                     cadenaoriginal &= txtCuenta.Text & "|"
                 End If
-                Writer.WriteStartAttribute("Banco")
-                Writer.WriteValue(Mid(CStr(cmbBanco.SelectedValue), 1, InStr(cmbBanco.SelectedValue, "-") - 1))
-                cadenaoriginal &= Mid(CStr(cmbBanco.SelectedValue), 1, InStr(cmbBanco.SelectedValue, "-") - 1) & "|"
+                If cmbBanco.SelectedValue IsNot Nothing Then
+                    Writer.WriteStartAttribute("Banco")
+                    Writer.WriteValue(Mid(CStr(cmbBanco.SelectedValue), 1, InStr(cmbBanco.SelectedValue, "-") - 1))
+                    cadenaoriginal &= Mid(CStr(cmbBanco.SelectedValue), 1, InStr(cmbBanco.SelectedValue, "-") - 1) & "|"
+                End If
                 If receptor_fecha_inicio_relacion_laboral.Length > 0 Then
                     Writer.WriteStartAttribute("FechaInicioRelLaboral")
                     Writer.WriteValue(receptor_fecha_inicio_relacion_laboral)
@@ -1032,9 +1034,9 @@ Partial Public Class frmReciboNomina
                         Dim clienteCFDI As New ZenlaLix.wsEdicomCFDI.CFDiClient
                         'valor fijo
                         If EsTest = True Then
-                            fileContent = clienteCFDI.getCfdiTest("PAC_USUARIO", "PAC_PASSWORD", fileContent)
+                            fileContent = clienteCFDI.getCfdiTest(ConfigurationManager.AppSettings("PacUsuarioTimbrado"), ConfigurationManager.AppSettings("PacPassword"), fileContent)
                         Else
-                            fileContent = clienteCFDI.getCfdi("PAC_USUARIO", "PAC_PASSWORD", fileContent)
+                            fileContent = clienteCFDI.getCfdi(ConfigurationManager.AppSettings("PacUsuarioTimbrado"), ConfigurationManager.AppSettings("PacPassword"), fileContent)
                         End If
                         zipStream = File.Open(Application.StartupPath & "\TempXML\" & CType(dblFolio, String) & "_Timbre.zip", FileMode.Create)
                         zipStream.Write(fileContent, 0, fileContent.Length)

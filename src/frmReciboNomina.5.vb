@@ -100,7 +100,7 @@ Partial Public Class frmReciboNomina
                             ' Hyphens and spaces are removed from the RFC, so "ABC-010101 XY1"
                             ' becomes "ABC010101XY1". strFolioFiscal carries every fiscal folio to
                             ' cancel in one call.
-                            ws1.cancelaCFDi("PAC_USER", "PAC_PASSWORD", Replace(Replace(strRfc, "-", ""), " ", ""), strFolioFiscal, vArrayDeBytes5, sqlReader("tipdocide_password_clave"))
+                            ws1.cancelaCFDi(ConfigurationManager.AppSettings("PacUsuarioCancelacion"), ConfigurationManager.AppSettings("PacPassword"), Replace(Replace(strRfc, "-", ""), " ", ""), strFolioFiscal, vArrayDeBytes5, sqlReader("tipdocide_password_clave"))
                         Catch ex As Exception
                             sqlReader.Close()
                             sqlTrans.Rollback()
@@ -150,13 +150,13 @@ Partial Public Class frmReciboNomina
                         vFichero5.Read(vArrayDeBytes5, 0, vTamanoDelFichero5)
                         vFichero5.Close()
                         Try
-                            ws1.cancelaCFDi("PAC_USER", "PAC_PASSWORD", Replace(Replace(strRfc, "-", ""), " ", ""), strFolioFiscal, vArrayDeBytes5, sqlReader("tipdocide_password_clave"))
+                            ws1.cancelaCFDi(ConfigurationManager.AppSettings("PacUsuarioCancelacion"), ConfigurationManager.AppSettings("PacPassword"), Replace(Replace(strRfc, "-", ""), " ", ""), strFolioFiscal, vArrayDeBytes5, sqlReader("tipdocide_password_clave"))
                         Catch ex As Exception
                             ' Only this branch retries with the asynchronous operation when the
                             ' synchronous call throws. The retry is waited for, and rollback
                             ' happens only if it also fails.
                             Try
-                                ws1.cancelaCFDiAsync("PAC_USER", "PAC_PASSWORD", Replace(Replace(strRfc, "-", ""), " ", ""), strFolioFiscal, vArrayDeBytes5, sqlReader("tipdocide_password_clave")).GetAwaiter().GetResult()
+                                ws1.cancelaCFDiAsync(ConfigurationManager.AppSettings("PacUsuarioCancelacion"), ConfigurationManager.AppSettings("PacPassword"), Replace(Replace(strRfc, "-", ""), " ", ""), strFolioFiscal, vArrayDeBytes5, sqlReader("tipdocide_password_clave")).GetAwaiter().GetResult()
                             Catch ex1 As Exception
                                 sqlReader.Close()
                                 sqlTrans.Rollback()

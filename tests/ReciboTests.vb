@@ -173,6 +173,10 @@ Public Class ReciboTests
         Dim xml = File.ReadAllText(Path.Combine(Application.StartupPath, "TempXML", "1.xml"))
         Assert.Contains("totalImpuestosRetenidos=""0.00""", xml)
         Assert.Contains("NumCtaPago=""""", xml)
+        ' Without a bank chosen the receipt goes without one.
+        frm.cmbBanco.SelectedIndex = -1
+        Assert.Equal(2, Guarda(frm, "Yes", "Yes").Count)
+        Assert.DoesNotContain(" Banco=", File.ReadAllText(Path.Combine(Application.StartupPath, "TempXML", "1.xml")))
         frm.Close()
     End Sub
 
