@@ -157,26 +157,26 @@ Public Class ReciboTests
         Assert.Contains("noCertificado", avisos(1))
         Assert.Equal(0, Datos.Scalar("SELECT COUNT(*) FROM nomina_recibo"))
         Assert.Equal(1, Datos.Scalar("SELECT tipdoc_folio FROM tipo_documento WHERE tipdoc_id = 'NOM'"))
-        ' Without the key's password there is no seal: its error is shown.
-        Datos.Exec("UPDATE tipo_documento_ide SET tipdocide_password_clave = 'otra'")
-        Assert.Equal("Error|No se pudo generar el sello digital'", Guarda(frm, "Yes", "OK", "OK").Last())
-        Assert.Equal(0, Datos.Scalar("SELECT COUNT(*) FROM nomina_recibo"))
         ' An ISR left blank, once accepted, counts as 0 in the XML; an account without a CLABE gives
         ' no digits of it.
-        Datos.Exec("UPDATE tipo_documento_ide SET tipdocide_password_clave = 'a0123456789'")
         Datos.Exec("INSERT INTO cuenta_bancaria VALUES ('555', '014', 'OTRO', NULL)")
         frm.NuevaCaptura()
         Captura(frm)
         frm.cmbBanco.SelectedValue = "014-555"
         frm.txtIsrRetenido.Text = ""
         Assert.Equal(2, Guarda(frm, "Yes", "Yes").Count)
-        Dim xml = File.ReadAllText(Path.Combine(Application.StartupPath, "TempXML", "1.xml"))
+        Dim rutaXml = Path.Combine(Application.StartupPath, "TempXML", "1.xml")
+        Dim xml = File.ReadAllText(rutaXml)
         Assert.Contains("totalImpuestosRetenidos=""0.00""", xml)
         Assert.Contains("NumCtaPago=""""", xml)
         ' Without a bank chosen the receipt goes without one.
         frm.cmbBanco.SelectedIndex = -1
         Assert.Equal(2, Guarda(frm, "Yes", "Yes").Count)
-        Assert.DoesNotContain(" Banco=", File.ReadAllText(Path.Combine(Application.StartupPath, "TempXML", "1.xml")))
+        Assert.DoesNotContain(" Banco=", File.ReadAllText(rutaXml))
+        ' Without the key's password there is no seal: its error is shown.
+        Datos.Exec("UPDATE tipo_documento_ide SET tipdocide_password_clave = 'otra'")
+        Assert.Equal("Error|No se pudo generar el sello digital'", Guarda(frm, "Yes", "Yes", "OK", "OK").Last())
+        Assert.Equal(0, Datos.Scalar("SELECT COUNT(*) FROM nomina_recibo"))
         frm.Close()
     End Sub
 
@@ -196,20 +196,19 @@ Public Class ReciboTests
     <Fact>
     Sub CancelacionFallidaSeRevierte()
         Dim frm = Abre()
+        ' The PAC refuses a receipt without its UUID, also when the call is retried.
+        Datos.Recibo(8, True, "", Today)
+        frm.ObtieneRecibo("NOM", 8, False)
+        Dim avisos = Ui.Answering({"Yes", "OK"}, Sub() frm.biCancelar.PerformClick())
+        Assert.Equal("ERROR|Ocurrió el siguiente error: 'UUID vacío'.", avisos.Last())
+        Assert.Equal(True, Datos.Scalar("SELECT nrec_estatus FROM nomina_recibo WHERE nrec_folio = 8"))
+        Assert.True(frm.biCancelar.Enabled)
         Datos.Recibo(7, True, "6F5E4D3C-2B1A-4098-8765-43210FEDCBA9", Today)
         Datos.Exec("UPDATE tipo_documento_ide SET tipdocide_password_clave = 'otra'")
         frm.ObtieneRecibo("NOM", 7, False)
-        Dim avisos = Ui.Answering({"Yes", "OK"}, Sub() frm.biCancelar.PerformClick())
+        avisos = Ui.Answering({"Yes", "OK"}, Sub() frm.biCancelar.PerformClick())
         Assert.Equal("ERROR|No se pudo obtener la clave privada para cancelar el documento digital", avisos.Last())
         Assert.Equal(True, Datos.Scalar("SELECT nrec_estatus FROM nomina_recibo WHERE nrec_folio = 7"))
-        Assert.True(frm.biCancelar.Enabled)
-        ' The PAC refuses a receipt without its UUID, also when the call is retried.
-        Datos.Exec("UPDATE tipo_documento_ide SET tipdocide_password_clave = 'a0123456789'")
-        Datos.Recibo(8, True, "", Today)
-        frm.ObtieneRecibo("NOM", 8, False)
-        avisos = Ui.Answering({"Yes", "OK"}, Sub() frm.biCancelar.PerformClick())
-        Assert.Equal("ERROR|Ocurrió el siguiente error: 'UUID vacío'.", avisos.Last())
-        Assert.Equal(True, Datos.Scalar("SELECT nrec_estatus FROM nomina_recibo WHERE nrec_folio = 8"))
         Assert.True(frm.biCancelar.Enabled)
         frm.Close()
     End Sub
