@@ -8,7 +8,7 @@ Imports System.Security.Cryptography.X509Certificates
 Imports System.ServiceModel
 Imports System.ServiceModel.Security
 Imports System.Net.Mail
-Imports diCrSysPKINet
+Imports CryptoSysPKI
 
 Partial Public Class frmReciboNomina
     Inherits System.Windows.Forms.Form

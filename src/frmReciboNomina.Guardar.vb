@@ -1,7 +1,7 @@
 Imports System.Data
 Imports System.Data.SqlClient
 Imports System.Xml
-Imports diCrSysPKINet
+Imports CryptoSysPKI
 Imports System.ServiceModel
 Imports System.Net.Security
 Imports System.Xml.Schema
