@@ -60,9 +60,9 @@ Partial Public Class frmReciboNomina
                 ' If no row matches the document type, the service is never called, yet the update
                 ' is still committed and success is shown.
                 While sqlReader.Read
-                    Dim ck2 As New Chilkat.Cert
-                    Dim success2 As Boolean = ck2.LoadFromFile(sqlReader("tipdocide_ruta_certificado"))
-                    If success2 = False Then
+                    Dim cert As New Chilkat.Cert
+                    Dim success As Boolean = cert.LoadFromFile(sqlReader("tipdocide_ruta_certificado"))
+                    If success = False Then
                         sqlReader.Close()
                         sqlTrans.Rollback()
                         sqlConn.Close()
@@ -73,13 +73,13 @@ Partial Public Class frmReciboNomina
                     ' If the certificate file already carries its private key, it is exported
                     ' directly. Otherwise the key is loaded from its own encrypted file and
                     ' attached first.
-                    If ck2.HasPrivateKey() Then
-                        Dim noPrivateKey As Boolean = True
+                    If cert.HasPrivateKey() Then
+                        Dim includeCertChain As Boolean = True
                         ' The PFX is written to the application folder under a fixed name, so each
                         ' cancellation overwrites it. The stored key password protects the file
                         ' and is also passed to the service.
-                        success2 = ck2.ExportToPfxFile(Application.StartupPath & "\myCert.pfx", sqlReader("tipdocide_password_clave"), noPrivateKey)
-                        If success2 = False Then
+                        success = cert.ExportToPfxFile(Application.StartupPath & "\myCert.pfx", sqlReader("tipdocide_password_clave"), includeCertChain)
+                        If success = False Then
                             sqlReader.Close()
                             sqlTrans.Rollback()
                             sqlConn.Close()
@@ -87,20 +87,20 @@ Partial Public Class frmReciboNomina
                             Return
                         End If
 
-                        Dim ws1 As New wsEdicomCFDI.CFDiClient
-                        Dim vFichero5 As FileStream
-                        vFichero5 = File.Open((Application.StartupPath & "\myCert.pfx"), FileMode.Open, FileAccess.Read)
+                        Dim clienteCFDI As New wsEdicomCFDI.CFDiClient
+                        Dim vFichero As FileStream
+                        vFichero = File.Open((Application.StartupPath & "\myCert.pfx"), FileMode.Open, FileAccess.Read)
                         ' A file larger than Int32.MaxValue bytes makes Convert.ToInt32 throw, and
                         ' the outer Catch handles that.
-                        Dim vTamanoDelFichero5 As Integer = Convert.ToInt32(vFichero5.Length)
-                        Dim vArrayDeBytes5(vTamanoDelFichero5 - 1) As Byte
-                        vFichero5.Read(vArrayDeBytes5, 0, vTamanoDelFichero5)
-                        vFichero5.Close()
+                        Dim vTamanoDelFichero As Integer = Convert.ToInt32(vFichero.Length)
+                        Dim vArrayDeBytes(vTamanoDelFichero - 1) As Byte
+                        vFichero.Read(vArrayDeBytes, 0, vTamanoDelFichero)
+                        vFichero.Close()
                         Try
                             ' Hyphens and spaces are removed from the RFC, so "ABC-010101 XY1"
                             ' becomes "ABC010101XY1". strFolioFiscal carries every fiscal folio to
                             ' cancel in one call.
-                            ws1.cancelaCFDi(ConfigurationManager.AppSettings("PacUsuarioCancelacion"), ConfigurationManager.AppSettings("PacPassword"), Replace(Replace(strRfc, "-", ""), " ", ""), strFolioFiscal, vArrayDeBytes5, sqlReader("tipdocide_password_clave"))
+                            clienteCFDI.cancelaCFDi(ConfigurationManager.AppSettings("PacUsuarioCancelacion"), ConfigurationManager.AppSettings("PacPassword"), Replace(Replace(strRfc, "-", ""), " ", ""), strFolioFiscal, vArrayDeBytes, sqlReader("tipdocide_password_clave"))
                         Catch ex As Exception
                             sqlReader.Close()
                             sqlTrans.Rollback()
@@ -112,9 +112,9 @@ Partial Public Class frmReciboNomina
                         Dim pkey As New Chilkat.PrivateKey
                         ' The same stored password opens both the PKCS#8 key file and the exported
                         ' PFX.
-                        success2 = pkey.LoadPkcs8EncryptedFile(sqlReader("tipdocide_ruta_clave"), sqlReader("tipdocide_password_clave"))
+                        success = pkey.LoadPkcs8EncryptedFile(sqlReader("tipdocide_ruta_clave"), sqlReader("tipdocide_password_clave"))
 
-                        If success2 = False Then
+                        If success = False Then
                             sqlReader.Close()
                             sqlTrans.Rollback()
                             sqlConn.Close()
@@ -122,9 +122,9 @@ Partial Public Class frmReciboNomina
                             Return
                         End If
 
-                        success2 = ck2.SetPrivateKey(pkey)
+                        success = cert.SetPrivateKey(pkey)
 
-                        If success2 = False Then
+                        If success = False Then
                             sqlReader.Close()
                             sqlTrans.Rollback()
                             sqlConn.Close()
@@ -132,9 +132,9 @@ Partial Public Class frmReciboNomina
                             Return
                         End If
 
-                        Dim noPrivateKey As Boolean = True
-                        success2 = ck2.ExportToPfxFile(Application.StartupPath & "\myCert.pfx", sqlReader("tipdocide_password_clave"), noPrivateKey)
-                        If success2 = False Then
+                        Dim includeCertChain As Boolean = True
+                        success = cert.ExportToPfxFile(Application.StartupPath & "\myCert.pfx", sqlReader("tipdocide_password_clave"), includeCertChain)
+                        If success = False Then
                             sqlReader.Close()
                             sqlTrans.Rollback()
                             sqlConn.Close()
@@ -142,21 +142,21 @@ Partial Public Class frmReciboNomina
                             Return
                         End If
 
-                        Dim ws1 As New wsEdicomCFDI.CFDiClient
-                        Dim vFichero5 As FileStream
-                        vFichero5 = File.Open((Application.StartupPath & "\myCert.pfx"), FileMode.Open, FileAccess.Read)
-                        Dim vTamanoDelFichero5 As Integer = Convert.ToInt32(vFichero5.Length)
-                        Dim vArrayDeBytes5(vTamanoDelFichero5 - 1) As Byte
-                        vFichero5.Read(vArrayDeBytes5, 0, vTamanoDelFichero5)
-                        vFichero5.Close()
+                        Dim clienteCFDI As New wsEdicomCFDI.CFDiClient
+                        Dim vFichero As FileStream
+                        vFichero = File.Open((Application.StartupPath & "\myCert.pfx"), FileMode.Open, FileAccess.Read)
+                        Dim vTamanoDelFichero As Integer = Convert.ToInt32(vFichero.Length)
+                        Dim vArrayDeBytes(vTamanoDelFichero - 1) As Byte
+                        vFichero.Read(vArrayDeBytes, 0, vTamanoDelFichero)
+                        vFichero.Close()
                         Try
-                            ws1.cancelaCFDi(ConfigurationManager.AppSettings("PacUsuarioCancelacion"), ConfigurationManager.AppSettings("PacPassword"), Replace(Replace(strRfc, "-", ""), " ", ""), strFolioFiscal, vArrayDeBytes5, sqlReader("tipdocide_password_clave"))
+                            clienteCFDI.cancelaCFDi(ConfigurationManager.AppSettings("PacUsuarioCancelacion"), ConfigurationManager.AppSettings("PacPassword"), Replace(Replace(strRfc, "-", ""), " ", ""), strFolioFiscal, vArrayDeBytes, sqlReader("tipdocide_password_clave"))
                         Catch ex As Exception
                             ' Only this branch retries with the asynchronous operation when the
                             ' synchronous call throws. The retry is waited for, and rollback
                             ' happens only if it also fails.
                             Try
-                                ws1.cancelaCFDiAsync(ConfigurationManager.AppSettings("PacUsuarioCancelacion"), ConfigurationManager.AppSettings("PacPassword"), Replace(Replace(strRfc, "-", ""), " ", ""), strFolioFiscal, vArrayDeBytes5, sqlReader("tipdocide_password_clave")).GetAwaiter().GetResult()
+                                clienteCFDI.cancelaCFDiAsync(ConfigurationManager.AppSettings("PacUsuarioCancelacion"), ConfigurationManager.AppSettings("PacPassword"), Replace(Replace(strRfc, "-", ""), " ", ""), strFolioFiscal, vArrayDeBytes, sqlReader("tipdocide_password_clave")).GetAwaiter().GetResult()
                             Catch ex1 As Exception
                                 sqlReader.Close()
                                 sqlTrans.Rollback()

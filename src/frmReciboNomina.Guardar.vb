@@ -133,17 +133,17 @@ Partial Public Class frmReciboNomina
                     Exit Sub
                 End Try
                 Dim i As Integer = 0
-                Dim o As Integer = 0
+                Dim linea As Integer = 0
                 Cmd.Parameters.AddWithValue("@clave", "")
                 Cmd.Parameters.AddWithValue("@concepto_desglose", "")
                 For i = 1 To fgDes.Rows.Count - 1
                     If IsNothing(fgDes.GetData(i, 0)) = False Then
-                        o = o + 1
+                        linea = linea + 1
                         Sql = "INSERT INTO nomina_recibo_desglose "
                         Sql &= "VALUES("
                         Sql &= "@tipdoc_id"
                         Sql &= "," & CType(dblFolio, String)
-                        Sql &= "," & CType(o, String)
+                        Sql &= "," & CType(linea, String)
                         If Mid(fgDes.GetDataDisplay(i, 0), 1, 1) = "P" Then
                             existe_percepcion = True
                             Cmd.Parameters("@clave").Value = Mid(fgDes.GetData(i, 0), 2, InStr(fgDes.GetData(i, 0), "-") - 2)
@@ -887,27 +887,27 @@ Partial Public Class frmReciboNomina
                 'FIN ATRIBUTOS DE COMPLEMENTO
 
                 'PERCEPCIONES
-                Dim TotalPercepciones As Double = 0
-                Dim TotalDeducciones As Double = 0
-                Dim TotalGravado As Double = 0
-                Dim TotalExcento As Double = 0
+                Dim TotalPercepcionesGravado As Double = 0
+                Dim TotalPercepcionesExento As Double = 0
+                Dim TotalDeduccionesGravado As Double = 0
+                Dim TotalDeduccionesExento As Double = 0
                 Dim tipoPercepDeduc As String = ""
                 Dim numeroPercepDeduc As String = ""
                 If existe_percepcion = True Then
                     For i = 1 To fgDes.Rows.Count - 1
-                        TotalPercepciones = TotalPercepciones + CDbl(fgDes.GetData(i, 2))
-                        TotalDeducciones = TotalDeducciones + CDbl(fgDes.GetData(i, 3))
-                        TotalGravado = TotalGravado + CDbl(fgDes.GetData(i, 4))
-                        TotalExcento = TotalExcento + CDbl(fgDes.GetData(i, 5))
+                        TotalPercepcionesGravado = TotalPercepcionesGravado + CDbl(fgDes.GetData(i, 2))
+                        TotalPercepcionesExento = TotalPercepcionesExento + CDbl(fgDes.GetData(i, 3))
+                        TotalDeduccionesGravado = TotalDeduccionesGravado + CDbl(fgDes.GetData(i, 4))
+                        TotalDeduccionesExento = TotalDeduccionesExento + CDbl(fgDes.GetData(i, 5))
                     Next
                     'INICIO PERCEPCIONES
                     Writer.WriteStartElement("nomina:Percepciones")
                     Writer.WriteStartAttribute("TotalGravado")
-                    Writer.WriteValue(Format(CDbl(TotalPercepciones), "f"))
-                    cadenaoriginal &= Format(CDbl(TotalPercepciones), "f") & "|"
+                    Writer.WriteValue(Format(CDbl(TotalPercepcionesGravado), "f"))
+                    cadenaoriginal &= Format(CDbl(TotalPercepcionesGravado), "f") & "|"
                     Writer.WriteStartAttribute("TotalExento")
-                    Writer.WriteValue(Format(CDbl(TotalDeducciones), "f"))
-                    cadenaoriginal &= Format(CDbl(TotalDeducciones), "f") & "|"
+                    Writer.WriteValue(Format(CDbl(TotalPercepcionesExento), "f"))
+                    cadenaoriginal &= Format(CDbl(TotalPercepcionesExento), "f") & "|"
                     Writer.WriteEndAttribute()
                     For i = 1 To fgDes.Rows.Count - 1
                         tipoPercepDeduc = ""
@@ -942,11 +942,11 @@ Partial Public Class frmReciboNomina
                 If existe_deduccion = True Then
                     Writer.WriteStartElement("nomina:Deducciones")
                     Writer.WriteStartAttribute("TotalGravado")
-                    Writer.WriteValue(Format(CDbl(TotalGravado), "f"))
-                    cadenaoriginal &= Format(CDbl(TotalGravado), "f") & "|"
+                    Writer.WriteValue(Format(CDbl(TotalDeduccionesGravado), "f"))
+                    cadenaoriginal &= Format(CDbl(TotalDeduccionesGravado), "f") & "|"
                     Writer.WriteStartAttribute("TotalExento")
-                    Writer.WriteValue(Format(CDbl(TotalExcento), "f"))
-                    cadenaoriginal &= Format(CDbl(TotalExcento), "f") & "|"
+                    Writer.WriteValue(Format(CDbl(TotalDeduccionesExento), "f"))
+                    cadenaoriginal &= Format(CDbl(TotalDeduccionesExento), "f") & "|"
                     Writer.WriteEndAttribute()
                     For i = 1 To fgDes.Rows.Count - 1
                         tipoPercepDeduc = ""
@@ -1135,13 +1135,13 @@ Partial Public Class frmReciboNomina
                         Try
                             Cmd.ExecuteScalar()
                             Dim fInfo As System.IO.FileInfo = New System.IO.FileInfo(Application.StartupPath & "\TempXML\QRCode.png")
-                            Dim imgLogo(Convert.ToInt32(fInfo.Length) - 1) As Byte
+                            Dim imgQR(Convert.ToInt32(fInfo.Length) - 1) As Byte
                             Dim fStream As System.IO.FileStream = New System.IO.FileStream(Application.StartupPath & "\TempXML\QRCode.png", System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read)
-                            Dim bytesLeidos As Integer = fStream.Read(imgLogo, 0, Convert.ToInt32(fInfo.Length))
+                            Dim bytesLeidos As Integer = fStream.Read(imgQR, 0, Convert.ToInt32(fInfo.Length))
                             fStream.Close()
                             Cmd.CommandText = "UPDATE documento_codigo_bd SET doccbd_imagen = @logo WHERE suc_id = '1' AND tipdoc_id = @tipdoc_id AND doc_folio = " & CType(dblFolio, String)
                             Cmd.Parameters.Add("@logo", SqlDbType.Image)
-                            Cmd.Parameters("@logo").Value = imgLogo
+                            Cmd.Parameters("@logo").Value = imgQR
                             Cmd.ExecuteNonQuery()
                         Catch ex As Exception
                             Trans.Rollback()

@@ -231,7 +231,7 @@ Public Class frmReciboNominaListado
         Dim Cmd As SqlClient.SqlCommand
         Dim Rs As SqlClient.SqlDataReader
         Dim sSQL As String
-        Dim lstStatus As New System.Collections.Specialized.ListDictionary()
+        Dim lstTiposDocumento As New System.Collections.Specialized.ListDictionary()
 
 
         SQLDb = DbConn()
@@ -256,7 +256,7 @@ Public Class frmReciboNominaListado
                 While Rs.Read
                     ' The key is tipdoc_id, so column 0 shows the document name instead of the id.
                     ' If this query fails, the grid is left unconfigured.
-                    lstStatus.Add(Rs("tipdoc_id"), Rs("tipdoc_nombre"))
+                    lstTiposDocumento.Add(Rs("tipdoc_id"), Rs("tipdoc_nombre"))
                 End While
                 Rs.Close()
             Catch ex As Exception
@@ -282,7 +282,7 @@ Public Class frmReciboNominaListado
         End If
 
         Me.fgListado.Cols(0).Caption = "Documento"
-        Me.fgListado.Cols(0).DataMap = lstStatus
+        Me.fgListado.Cols(0).DataMap = lstTiposDocumento
         Me.fgListado.Cols(1).Caption = "Folio"
         Me.fgListado.Cols(2).Caption = "Empleado"
         Me.fgListado.Cols(3).Caption = "Fecha Emision"

@@ -14,10 +14,10 @@ Module mSAT
     Dim TextBytes As Byte() ' Text (UTF-8)
     Dim DigestBytes As Byte() ' Digest (SHA-1)
     Dim SignatureBlock As Byte() ' RSA Signature block
-    Dim KeyBits As Integer ' Length of RSA key in bytes
+    Dim KeyBytes As Integer ' Length of RSA key in bytes
     Dim EncryptedSigB64 As String = ""
     '
-    Dim EncryptedSig As StringBuilder = New StringBuilder()
+    Dim sbPrivateKey As StringBuilder = New StringBuilder()
     ' 1. Create the digest of the original string
     TextBytes = Encoding.UTF8.GetBytes(strCadenaOriginal) ' ensure UTF-8!
     ' The digest covers the UTF-8 bytes. Hashing the same text in another encoding gives a
@@ -29,25 +29,25 @@ Module mSAT
     End If
     Console.WriteLine("Digest=" & Cnv.ToHex(DigestBytes))
     ' 2. Read private key (need to supply password to decrypt)
-    EncryptedSig = Rsa.ReadEncPrivateKey(strKeyFile, strPassword)
+    sbPrivateKey = Rsa.ReadEncPrivateKey(strKeyFile, strPassword)
     ' An empty result means the key file could not be read or the password was wrong.
-    If EncryptedSig.Length = 0 Then
+    If sbPrivateKey.Length = 0 Then
       MessageBox.Show("ERROR: Failed to read private key")
       Return ""
     End If
     ' This is the byte length of the modulus, e.g. 128 for a 1024-bit key. The encoded block must
     ' be exactly this long for the raw private transform.
-    KeyBits = Rsa.KeyBytes(EncryptedSig.ToString)
+    KeyBytes = Rsa.KeyBytes(sbPrivateKey.ToString)
     ' 3. Encode the digest for signing
-    SignatureBlock = Rsa.EncodeDigestForSignature(KeyBits, DigestBytes, HashAlgorithm.SHA1)
+    SignatureBlock = Rsa.EncodeDigestForSignature(KeyBytes, DigestBytes, HashAlgorithm.SHA1)
     If SignatureBlock.Length = 0 Then
       MessageBox.Show("ERROR with Rsa.EncodeDigestForSignature")
       Return ""
     End If
     ' 4. Apply RSA 'private' transform
-    SignatureBlock = Rsa.RawPrivate(SignatureBlock, EncryptedSig.ToString)
+    SignatureBlock = Rsa.RawPrivate(SignatureBlock, sbPrivateKey.ToString)
     ' 5. Clean up sensitive string
-    Wipe.String(EncryptedSig)
+    Wipe.String(sbPrivateKey)
     ' Base64 encode signature block
     EncryptedSigB64 = Convert.ToBase64String(SignatureBlock)
     ' The key string was wiped above, so it must not be used past that point. For a 128-byte block
@@ -102,9 +102,9 @@ Module mSAT
     baMD5Digest = Rsa.DecodeDigestForSignature(baSignature)
     ' DecodeDigestForSignature above strips the signature encoding and leaves only the digest
     ' bytes.
-    Dim strcheck2 As String
-    strcheck2 = Cnv.ToHex(baMD5Digest)
-    Console.WriteLine("MD5 digest as hex: " & strcheck2)
+    Dim strDigestHex As String
+    strDigestHex = Cnv.ToHex(baMD5Digest)
+    Console.WriteLine("MD5 digest as hex: " & strDigestHex)
     ' Lowercase hex. ValidaSignature compares while ignoring case, so the case here does not
     ' decide the result.
     strCheckDigest = LCase(Cnv.ToHex(baMD5Digest))
@@ -120,7 +120,6 @@ Module mSAT
     Dim fileDigest As String
     ' Calcula SHA1 de la cadena original
     ' Output digest as hexadecimal
-    Dim strReturn As String
     ' Pipe-delimited original string that opens and closes with "||". Every character counts,
     ' including accents and spaces, so any edit changes the digest and breaks the match in
     ' ValidaSignature.
@@ -130,8 +129,7 @@ Module mSAT
     TextToSignBytes = Encoding.UTF8.GetBytes(TextToSign) ' ensure UTF-8!
     fileDigest = Hash.HexFromBytes(TextToSignBytes, HashAlgorithm.SHA1)
     Console.WriteLine("Digest=" & fileDigest)
-    strReturn = fileDigest
-    Return strReturn
+    Return fileDigest
   End Function
   ''' <summary>
   ''' Test routine that confirms the private key file and the certificate hold the two halves of the
@@ -246,10 +244,10 @@ Module mSAT
   End Sub
   Public Sub Mex_SAT_SerialNumber()
     Dim strNumeroCertificado As String
-    Dim strCadenaSerialNumber As String = "AAA010101AAAsd.cer"
+    Dim strCerCSD As String = "AAA010101AAAsd.cer"
     Dim strSerialSATFormat As String
 
-    strNumeroCertificado = X509.CertSerialNumber(strCadenaSerialNumber)
+    strNumeroCertificado = X509.CertSerialNumber(strCerCSD)
     Console.WriteLine("X.509 Serial Number=0x" & strNumeroCertificado)
 
     ' Each hex byte pair of the serial number is read as one character of the default code page.
@@ -261,19 +259,19 @@ Module mSAT
     ' Query certificate object in "Certificado" string format
     Dim strName As String
     ' The X509 functions here take this Base64 certificate text in place of a file name.
-    Dim strNumeroCertificado As String = "MIIDhDCCAmygAwIBAgIUMTAwMDEyMDAwMDAwMDAwMjI1MTcwDQYJKoZIhvcNAQEFBQAwgcMxGTAXBgNVBAcTEENpdWRhZCBkZSBNZXhpY28xFTATBgNVBAgTDE1leGljbywgRC5GLjELMAkGA1UEBhMCTVgxGjAYBgNVBAMTEUFDIGRlIFBydWViYXMgU0FUMTYwNAYDVQQLFC1BZG1pbmlzdHJhY2nzbiBkZSBTZWd1cmlkYWQgZGUgbGEgSW5mb3JtYWNp824xLjAsBgNVBAoUJVNlcnZpY2lvIGRlIEFkbWluaXN0cmFjafNuIFRyaWJ1dGFyaWEwHhcNMDgwODIxMTUyMjA4WhcNMTAwODIxMTUyMjA4WjCBmDElMCMGA1UELRMcQUFBMDEwMTAxQUFBIC8gQUFBQTAxMDEwMUFBQTEeMBwGA1UEBRMVIC8gQUFBQTAxMDEwMUhERlJYWDAxMRIwEAYDVQQKEwlNYXRyaXogU0ExEzARBgNVBAsTClVuaWRhZCAxMCAxEjAQBgNVBAMTCU1hdHJpeiBTQTESMBAGA1UEKRMJTWF0cml6IFNBMIGfMA0GCSqGSIb3DQEBAQUAA4GNADCBiQKBgQDpmiW1q9gyzCFtMcbaFDJexk2IpLoTdNXg4ToGRZ/f+hIjmj3N6ODWX1ARNFGYocEHf113GpW5Oe/mj6UqhBpiH4JRTNR4Udb8myJTArIlODynVHuIUuyhKo7gbMbDdXjilTAYY2XWQuQ7aDtWwntUmNg4vAC/F3OtRz3+y9wM5QIDAQABox0wGzAMBgNVHRMBAf8EAjAAMAsGA1UdDwQEAwIGwDANBgkqhkiG9w0BAQUFAAOCAQEAafyD4gMsOvq7E3raPntmQlJTxpWwNySqskE7fe23HVL9UKFCUlWWx/W8gluxIX9S19y17iWnGbtmbNddHxG5PznPsy/a8PlwNHjDW0FOpia2LsvDrNcdPiJhzL/1OVagkenffFf8bLEetF3ktxZ7ifcH1yxVxpZ7PS/pe8YIOpWRuMmTV4ypGdsw9TW3HVP5IJ/canuQGPTb3LQ8ojihW2dHnC6ojaWW4GHFSZAPhQJ/DaH/UgFjaQke/RBtoAketfROdG+1qYeA1q/is04O4AXNmMByGp7ZnvGNrO9LDBvs3eKN4ZYcQyjxFEbr1X/xUqHCRF1VEkkC5jJQ1ktC4g=="
+    Dim strCertificado As String = "MIIDhDCCAmygAwIBAgIUMTAwMDEyMDAwMDAwMDAwMjI1MTcwDQYJKoZIhvcNAQEFBQAwgcMxGTAXBgNVBAcTEENpdWRhZCBkZSBNZXhpY28xFTATBgNVBAgTDE1leGljbywgRC5GLjELMAkGA1UEBhMCTVgxGjAYBgNVBAMTEUFDIGRlIFBydWViYXMgU0FUMTYwNAYDVQQLFC1BZG1pbmlzdHJhY2nzbiBkZSBTZWd1cmlkYWQgZGUgbGEgSW5mb3JtYWNp824xLjAsBgNVBAoUJVNlcnZpY2lvIGRlIEFkbWluaXN0cmFjafNuIFRyaWJ1dGFyaWEwHhcNMDgwODIxMTUyMjA4WhcNMTAwODIxMTUyMjA4WjCBmDElMCMGA1UELRMcQUFBMDEwMTAxQUFBIC8gQUFBQTAxMDEwMUFBQTEeMBwGA1UEBRMVIC8gQUFBQTAxMDEwMUhERlJYWDAxMRIwEAYDVQQKEwlNYXRyaXogU0ExEzARBgNVBAsTClVuaWRhZCAxMCAxEjAQBgNVBAMTCU1hdHJpeiBTQTESMBAGA1UEKRMJTWF0cml6IFNBMIGfMA0GCSqGSIb3DQEBAQUAA4GNADCBiQKBgQDpmiW1q9gyzCFtMcbaFDJexk2IpLoTdNXg4ToGRZ/f+hIjmj3N6ODWX1ARNFGYocEHf113GpW5Oe/mj6UqhBpiH4JRTNR4Udb8myJTArIlODynVHuIUuyhKo7gbMbDdXjilTAYY2XWQuQ7aDtWwntUmNg4vAC/F3OtRz3+y9wM5QIDAQABox0wGzAMBgNVHRMBAf8EAjAAMAsGA1UdDwQEAwIGwDANBgkqhkiG9w0BAQUFAAOCAQEAafyD4gMsOvq7E3raPntmQlJTxpWwNySqskE7fe23HVL9UKFCUlWWx/W8gluxIX9S19y17iWnGbtmbNddHxG5PznPsy/a8PlwNHjDW0FOpia2LsvDrNcdPiJhzL/1OVagkenffFf8bLEetF3ktxZ7ifcH1yxVxpZ7PS/pe8YIOpWRuMmTV4ypGdsw9TW3HVP5IJ/canuQGPTb3LQ8ojihW2dHnC6ojaWW4GHFSZAPhQJ/DaH/UgFjaQke/RBtoAketfROdG+1qYeA1q/is04O4AXNmMByGp7ZnvGNrO9LDBvs3eKN4ZYcQyjxFEbr1X/xUqHCRF1VEkkC5jJQ1ktC4g=="
     ' Name fields are returned separated by ";".
-    strName = X509.CertIssuerName(strNumeroCertificado, ";")
+    strName = X509.CertIssuerName(strCertificado, ";")
     Console.WriteLine("ISSUER= [" & strName & "]")
-    strName = X509.CertSubjectName(strNumeroCertificado, ";")
+    strName = X509.CertSubjectName(strCertificado, ";")
     Console.WriteLine("SUBJECT=[" & strName & "]")
-    strName = X509.CertSerialNumber(strNumeroCertificado)
+    strName = X509.CertSerialNumber(strCertificado)
     Console.WriteLine("X.509 Serial Number=0x" & strName)
-    strName = X509.CertExpiresOn(strNumeroCertificado)
+    strName = X509.CertExpiresOn(strCertificado)
     Console.WriteLine("Expires on: " & strName)
     Dim QueryString As String
     QueryString = "signatureAlgorithm"
-    strName = X509.QueryCert(strNumeroCertificado, QueryString)
+    strName = X509.QueryCert(strCertificado, QueryString)
     Console.WriteLine(QueryString & "=" & strName)
 
   End Sub

@@ -14,11 +14,11 @@ Module modZenlaLix
     Function DbConn() As SqlConnection
         If Len(strServidor) <> 0 Then
 
-            Dim dbVenta As New SqlConnection("data source=" & _
+            Dim dbConexion As New SqlConnection("data source=" & _
                                                strServidor & ";" & _
                                                ConfigurationManager.ConnectionStrings("ant").ConnectionString)
             Try
-                dbVenta.Open()
+                dbConexion.Open()
             Catch objError As SqlException
                 MessageBox.Show("No se puede conectar a la base de datos " & _
                                             "debido a la siguiente causa: " & _
@@ -27,7 +27,7 @@ Module modZenlaLix
                 Return Nothing
             End Try
 
-            Return dbVenta
+            Return dbConexion
 
         Else
 
@@ -41,21 +41,21 @@ Module modZenlaLix
     ''' Unlike DbConn, a failed open returns Nothing without any message.
     ''' </summary>
     Function DbTech() As SqlConnection
-        Dim dbVenta As New SqlConnection(ConfigurationManager.ConnectionStrings("techdb").ConnectionString)
+        Dim dbConexion As New SqlConnection(ConfigurationManager.ConnectionStrings("techdb").ConnectionString)
         Try
-            dbVenta.Open()
+            dbConexion.Open()
         Catch objError As SqlException
             Return Nothing
         End Try
 
-        Return dbVenta
+        Return dbConexion
     End Function
 
     Sub ObtieneConceptos()
-        Dim dbVenta As SqlConnection = DbConn()
-        If dbVenta IsNot Nothing Then
+        Dim dbConexion As SqlConnection = DbConn()
+        If dbConexion IsNot Nothing Then
             Dim cmdConsulta As New SqlCommand
-            cmdConsulta.Connection = dbVenta
+            cmdConsulta.Connection = dbConexion
 
             Dim rsDatos As SqlDataReader
 
@@ -82,7 +82,7 @@ Module modZenlaLix
                 MessageBox.Show("Ocurrió el siguiente error: '" & ex.Message & "'", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
             ' Runs whether or not the query succeeded.
-            dbVenta.Close()
+            dbConexion.Close()
 
         End If
 
