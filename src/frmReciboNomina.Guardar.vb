@@ -45,7 +45,7 @@ Partial Public Class frmReciboNomina
             Cmd.Connection = Cnn
             Cmd.Transaction = Trans
             Cmd.CommandTimeout = 0
-            Cmd.Parameters.AddWithValue("@tipdoc_id", CStr(cmbTipoDocumento.SelectedValue & ""))
+            Cmd.Parameters.AddWithValue("@tipdoc_id", cmbTipoDocumento.SelectedValue & "")
             Dim Sql As String = ""
             Dim RdrAux As SqlDataReader
             Dim Hora As String = ""
@@ -149,7 +149,7 @@ Partial Public Class frmReciboNomina
                             Cmd.Parameters("@clave").Value = Mid(fgDes.GetData(i, 0), 2, InStr(fgDes.GetData(i, 0), "-") - 2)
                             Sql &= ",@clave"
                             Sql &= ",''"
-                            Cmd.Parameters("@concepto_desglose").Value = CStr(fgDes.GetData(i, 1) & "")
+                            Cmd.Parameters("@concepto_desglose").Value = fgDes.GetData(i, 1) & ""
                             Sql &= ",@concepto_desglose"
                             Sql &= "," & fgDes.GetData(i, 2)
                             Sql &= "," & fgDes.GetData(i, 3)
@@ -159,7 +159,7 @@ Partial Public Class frmReciboNomina
                             Sql &= ",''"
                             Cmd.Parameters("@clave").Value = Mid(fgDes.GetData(i, 0), 2, InStr(fgDes.GetData(i, 0), "-") - 2)
                             Sql &= ",@clave"
-                            Cmd.Parameters("@concepto_desglose").Value = CStr(fgDes.GetData(i, 1) & "")
+                            Cmd.Parameters("@concepto_desglose").Value = fgDes.GetData(i, 1) & ""
                             Sql &= ",@concepto_desglose"
                             Sql &= "," & fgDes.GetData(i, 4)
                             Sql &= "," & fgDes.GetData(i, 5)
@@ -903,11 +903,11 @@ Partial Public Class frmReciboNomina
                     'INICIO PERCEPCIONES
                     Writer.WriteStartElement("nomina:Percepciones")
                     Writer.WriteStartAttribute("TotalGravado")
-                    Writer.WriteValue(Format(CDbl(TotalPercepcionesGravado), "f"))
-                    cadenaoriginal &= Format(CDbl(TotalPercepcionesGravado), "f") & "|"
+                    Writer.WriteValue(Format(TotalPercepcionesGravado, "f"))
+                    cadenaoriginal &= Format(TotalPercepcionesGravado, "f") & "|"
                     Writer.WriteStartAttribute("TotalExento")
-                    Writer.WriteValue(Format(CDbl(TotalPercepcionesExento), "f"))
-                    cadenaoriginal &= Format(CDbl(TotalPercepcionesExento), "f") & "|"
+                    Writer.WriteValue(Format(TotalPercepcionesExento, "f"))
+                    cadenaoriginal &= Format(TotalPercepcionesExento, "f") & "|"
                     Writer.WriteEndAttribute()
                     For i = 1 To fgDes.Rows.Count - 1
                         tipoPercepDeduc = ""
@@ -942,11 +942,11 @@ Partial Public Class frmReciboNomina
                 If existe_deduccion = True Then
                     Writer.WriteStartElement("nomina:Deducciones")
                     Writer.WriteStartAttribute("TotalGravado")
-                    Writer.WriteValue(Format(CDbl(TotalDeduccionesGravado), "f"))
-                    cadenaoriginal &= Format(CDbl(TotalDeduccionesGravado), "f") & "|"
+                    Writer.WriteValue(Format(TotalDeduccionesGravado, "f"))
+                    cadenaoriginal &= Format(TotalDeduccionesGravado, "f") & "|"
                     Writer.WriteStartAttribute("TotalExento")
-                    Writer.WriteValue(Format(CDbl(TotalDeduccionesExento), "f"))
-                    cadenaoriginal &= Format(CDbl(TotalDeduccionesExento), "f") & "|"
+                    Writer.WriteValue(Format(TotalDeduccionesExento, "f"))
+                    cadenaoriginal &= Format(TotalDeduccionesExento, "f") & "|"
                     Writer.WriteEndAttribute()
                     For i = 1 To fgDes.Rows.Count - 1
                         tipoPercepDeduc = ""

@@ -394,7 +394,6 @@ Public Class frmReciboNominaListado
                     ' exist in the grid's StyleInfo.
                     If CInt(Me.fgListado.GetData(k, 6)) = 0 Then
                         Dim rng As CellRange
-                        rng = Nothing
                         rng = Me.fgListado.GetCellRange(k, 0, k, Me.fgListado.Cols.Count - 1)
                         rng.Style = Me.fgListado.Styles("CancelStyle")
                     End If
@@ -422,12 +421,10 @@ Public Class frmReciboNominaListado
         For k = 1 To Me.fgListado.Rows.Count - 1
             If CInt(Me.fgListado.GetData(k, 6)) = 0 Then
                 Dim rng As CellRange
-                rng = Nothing
                 rng = Me.fgListado.GetCellRange(k, 0, k, Me.fgListado.Cols.Count - 1)
                 rng.Style = Me.fgListado.Styles("CancelStyle")
             Else
                 Dim rng As CellRange
-                rng = Nothing
                 rng = Me.fgListado.GetCellRange(k, 0, k, Me.fgListado.Cols.Count - 1)
                 rng.Style = Me.fgListado.Styles("Normal")
             End If
