@@ -1,6 +1,6 @@
 Imports ZenlaLix
 
-' Job 3: the employees screen.
+' The employees screen.
 Public Class EmpleadosTests
 
     Private Function Abre() As frmEmpleados

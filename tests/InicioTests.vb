@@ -1,6 +1,6 @@
 Imports System.IO
 
-' Job 1: the program starts with its login dialog, and cancelling the login ends it.
+' The program starts with its login dialog, and cancelling the login ends it.
 Public Class InicioTests
 
     Private Shared Function Xdotool(args As String) As String

@@ -1,6 +1,6 @@
 Imports ZenlaLix
 
-' Jobs 6 and 7: the receipt list opened from Buscar, its conditions and results, and opening or
+' The receipt list opened from Buscar, its conditions and results, and opening or
 ' cloning a receipt from it.
 Public Class ListadoTests
 

@@ -1,6 +1,6 @@
 Imports ZenlaLix
 
-' Job 2: the login dialog. The licence date (PP) of each company stays in force: only an expired
+' The login dialog. The licence date (PP) of each company stays in force: only an expired
 ' one is written here, and the licensed state is prepared the way Load leaves it.
 Public Class LoginTests
 

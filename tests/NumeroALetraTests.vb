@@ -1,6 +1,6 @@
 Imports ZenlaLix
 
-' Job 10: the amount in words of modZenlaLix.NumeroALetra.
+' The amount in words of modZenlaLix.NumeroALetra.
 Public Class NumeroALetraTests
 
     <Fact>

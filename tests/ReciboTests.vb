@@ -1,7 +1,7 @@
 Imports System.IO
 Imports ZenlaLix
 
-' Jobs 4, 5, 8 and 9: capturing, saving and stamping, cancelling and closing a receipt.
+' Capturing, saving and stamping, cancelling and closing a receipt.
 Public Class ReciboTests
 
     Friend Shared Function Abre() As frmReciboNomina

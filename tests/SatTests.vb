@@ -3,7 +3,7 @@ Imports System.Security.Cryptography
 Imports System.Security.Cryptography.X509Certificates
 Imports ZenlaLix
 
-' Job 11: mSAT's seal routines, computed for real on the key and certificates made for the tests
+' mSAT's seal routines, computed for real on the key and certificates made for the tests
 ' (tests/Data: ca.cer, csd.cer and csd.key with the password the routines use).
 Public Class SatTests
     Private ReadOnly Datos As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data")
