@@ -53,7 +53,7 @@ Public Class ListadoTests
 
         Arrastra(lista, "Empleado")
         Assert.Equal(4, lista.fgCon.Rows.Count)
-        Assert.Equal({"Empleado", "c.nemp_nombre", "STR"}, {3, 4}.Select(Function(c) lista.fgCon.GetData(3, c)).Prepend(lista.fgCon.GetData(3, 0)))
+        Assert.Equal({"Empleado", "c.nemp_nombre", "STR"}, {0, 3, 4}.Select(Function(c) lista.fgCon.GetData(3, c)))
         Assert.True(Ui.Escribe(lista.fgCon, 3, 2, "Ana"))
         Assert.Equal({"FALTA INFORMACION|Necesita especificar el 'Operador' para la condición 3."}, Filtra(lista))
         Assert.True(Ui.Elige(lista.fgCon, 3, 1, "Es como"))
@@ -64,9 +64,9 @@ Public Class ListadoTests
         Assert.Equal({False, True}, {1, 2}.Select(Function(i) Cancelado(lista, i)))
 
         ' Two clicks on the Folio header sort it descending.
-        Dim folio = TextRenderer.MeasureText("Recibo de nómina", lista.fgListado.Font).Width + 44
-        Ui.Clic(lista.fgListado, 0, folio)
-        Ui.Clic(lista.fgListado, 0, folio)
+        Dim folioX = TextRenderer.MeasureText("Recibo de nómina", lista.fgListado.Font).Width + 44
+        Ui.Clic(lista.fgListado, 0, folioX)
+        Ui.Clic(lista.fgListado, 0, folioX)
         Assert.Equal({2, 1}, Folios(lista))
         Assert.Equal({True, False}, {1, 2}.Select(Function(i) Cancelado(lista, i)))
 

@@ -6,16 +6,15 @@ Imports ZenlaLix
 ' mSAT's seal routines, computed for real on the key and certificates made for the tests
 ' (tests/Data: ca.cer, csd.cer and csd.key with the password the routines use).
 Public Class SatTests
-    Private ReadOnly Datos As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data")
 
     ' Runs a routine where the files it names stand, and returns what it wrote.
     Private Function Salida(rutina As Action) As String
         Dim dir = Path.Combine(Path.GetTempPath(), "zl-sat")
         Directory.CreateDirectory(dir)
-        File.Copy(Path.Combine(Datos, "csd.cer"), Path.Combine(dir, "aaa010101aaa_CSD_01.cer"), True)
-        File.Copy(Path.Combine(Datos, "csd.cer"), Path.Combine(dir, "AAA010101AAAsd.cer"), True)
-        File.Copy(Path.Combine(Datos, "csd.key"), Path.Combine(dir, "aaa010101aaa_CSD_01.key"), True)
-        File.Copy(Path.Combine(Datos, "ca.cer"), Path.Combine(dir, "AC_SAT2048.cer"), True)
+        File.Copy(Path.Combine(Datos.Dir, "csd.cer"), Path.Combine(dir, "aaa010101aaa_CSD_01.cer"), True)
+        File.Copy(Path.Combine(Datos.Dir, "csd.cer"), Path.Combine(dir, "AAA010101AAAsd.cer"), True)
+        File.Copy(Path.Combine(Datos.Dir, "csd.key"), Path.Combine(dir, "aaa010101aaa_CSD_01.key"), True)
+        File.Copy(Path.Combine(Datos.Dir, "ca.cer"), Path.Combine(dir, "AC_SAT2048.cer"), True)
         File.WriteAllText(Path.Combine(dir, "Muestra-v2_PipedString-UTF8.txt"), "||3.2|Peña|1.00||")
         Dim antes = Environment.CurrentDirectory, consola = Console.Out, texto As New StringWriter
         Environment.CurrentDirectory = dir
@@ -30,16 +29,16 @@ Public Class SatTests
     End Function
 
     Private Function Verifica(texto As String, sello As String) As Boolean
-        Dim rsa As RSACryptoServiceProvider = New X509Certificate2(Path.Combine(Datos, "csd.cer")).PublicKey.Key
+        Dim rsa As RSACryptoServiceProvider = New X509Certificate2(Path.Combine(Datos.Dir, "csd.cer")).PublicKey.Key
         Return rsa.VerifyData(Text.Encoding.UTF8.GetBytes(texto), "SHA1", Convert.FromBase64String(sello))
     End Function
 
     <Fact>
     Sub SelloYComprobaciones()
-        Dim sello = mSAT.GeneraSelloDigital("||3.2|Peña|1.00||", Path.Combine(Datos, "csd.key"), "a0123456789")
+        Dim sello = mSAT.GeneraSelloDigital("||3.2|Peña|1.00||", Path.Combine(Datos.Dir, "csd.key"), "a0123456789")
         Assert.True(Verifica("||3.2|Peña|1.00||", sello))
 
-        Dim cert As New X509Certificate2(Path.Combine(Datos, "csd.cer"))
+        Dim cert As New X509Certificate2(Path.Combine(Datos.Dir, "csd.cer"))
         Dim s = Salida(AddressOf mSAT.CreaSignature)
         Assert.Contains("SIGNATURE VALUE=" & sello, s)
         Assert.Contains("OK, key strings match.", Salida(AddressOf mSAT.Mex_CheckKeyAndCertMatch))
@@ -70,7 +69,7 @@ Public Class SatTests
 
     <Fact>
     Sub FallasDeLlaveYEmisor()
-        Dim vistos = Ui.Answering({"OK"}, Sub() Assert.Equal("", mSAT.GeneraSelloDigital("||x||", Path.Combine(Datos, "csd.key"), "otra")))
+        Dim vistos = Ui.Answering({"OK"}, Sub() Assert.Equal("", mSAT.GeneraSelloDigital("||x||", Path.Combine(Datos.Dir, "csd.key"), "otra")))
         Assert.Equal({"|ERROR: Failed to read private key"}, vistos)
         Assert.Contains("ERROR: Validation failed", Salida(Sub()
                                                              File.Copy("aaa010101aaa_CSD_01.cer", "AC_SAT2048.cer", True)

@@ -459,11 +459,11 @@ Namespace C1.Win.C1FlexGrid
 
         ' Lays out the scroll bars for the rows and columns there are, then repaints.
         Friend Sub Changed()
-            Dim h = Rows.DefaultSize, W = ClientSize.Width, H2 = ClientSize.Height
+            Dim h = Rows.DefaultSize, clientW = ClientSize.Width, clientH = ClientSize.Height
             Dim tw = VisCols().Sum(Function(i) Cols(i).Width)
-            Dim vN = rws.Count * h > H2, hN = tw > W - If(vN, vs.Width, 0)
-            If hN AndAlso Not vN Then vN = rws.Count * h > H2 - hs.Height
-            Dim dw = W - If(vN, vs.Width, 0), dh = H2 - If(hN, hs.Height, 0)
+            Dim vN = rws.Count * h > clientH, hN = tw > clientW - If(vN, vs.Width, 0)
+            If hN AndAlso Not vN Then vN = rws.Count * h > clientH - hs.Height
+            Dim dw = clientW - If(vN, vs.Width, 0), dh = clientH - If(hN, hs.Height, 0)
             nvis = Math.Max(1, dh \ h - 1)
             vs.SetBounds(dw, 0, vs.Width, dh)
             hs.SetBounds(0, dh, dw, hs.Height)

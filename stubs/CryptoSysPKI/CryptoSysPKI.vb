@@ -194,10 +194,10 @@ Namespace CryptoSysPKI
         ' 0 when the issuer's certificate signed the certificate, -1 when it did not, 1 when either
         ' certificate cannot be read.
         Public Shared Function VerifyCert(cert As String, issuerCert As String) As Integer
-            Dim c = ReadCert(cert), i = ReadCert(issuerCert)
-            If c Is Nothing OrElse i Is Nothing Then Return 1
+            Dim c = ReadCert(cert), issuer = ReadCert(issuerCert)
+            If c Is Nothing OrElse issuer Is Nothing Then Return 1
             Try
-                c.Verify(i.GetPublicKey())
+                c.Verify(issuer.GetPublicKey())
                 Return 0
             Catch
                 Return -1

@@ -50,11 +50,11 @@ Namespace SqlServer
             Dim s = Tk.FindIndex(Function(x) x.ToUpperInvariant() = "SELECT")
             If s >= 0 Then
                 Items = New List(Of Integer) From {s + 1} : Fines = New List(Of Integer)
-                Dim k = s + 1, dd = 0
-                While k < Tk.Count AndAlso dd >= 0 AndAlso Not (dd = 0 AndAlso (Up(k) = "FROM" OrElse Tk(k) = ";"))
-                    If Tk(k) = "(" Then dd += 1
-                    If Tk(k) = ")" Then dd -= 1
-                    If dd = 0 AndAlso Tk(k) = "," Then Fines.Add(k) : Items.Add(k + 1)
+                Dim k = s + 1, d = 0
+                While k < Tk.Count AndAlso d >= 0 AndAlso Not (d = 0 AndAlso (Up(k) = "FROM" OrElse Tk(k) = ";"))
+                    If Tk(k) = "(" Then d += 1
+                    If Tk(k) = ")" Then d -= 1
+                    If d = 0 AndAlso Tk(k) = "," Then Fines.Add(k) : Items.Add(k + 1)
                     If Tk(k) = "*" AndAlso (k = Items.Last() OrElse Tk(k - 1) = ".") Then Items = Nothing : Exit While
                     k += 1
                 End While
