@@ -19,11 +19,11 @@ Partial Public Class frmReciboNomina
             sqlCmd.Connection = sqlConn
             sqlCmd.Transaction = sqlTrans
             Dim strSql As String = ""
-            strSql = "UPDATE nomina_recibo " : _
-            strSql = strSql & "SET " : _
-            strSql = strSql & "nrec_estatus = 0 " : _
-            strSql = strSql & "WHERE " : _
-            strSql = strSql & "tipdoc_id = @tipdoc_id AND " : _
+            strSql = "UPDATE nomina_recibo "
+            strSql = strSql & "SET "
+            strSql = strSql & "nrec_estatus = 0 "
+            strSql = strSql & "WHERE "
+            strSql = strSql & "tipdoc_id = @tipdoc_id AND "
             strSql = strSql & "nrec_folio = @nrec_folio"
             sqlCmd.CommandText = strSql
             ' Concatenating with "" turns a Nothing selection into an empty string.
@@ -39,13 +39,13 @@ Partial Public Class frmReciboNomina
             End Try
 
             'ESTATUS DE CANCELACION DEL COMPROBANTE CON EL CLIENTE
-            strSql = "SELECT " : _
-            strSql = strSql & "tipdocide_ruta_clave, " : _
-            strSql = strSql & "tipdocide_ruta_certificado, " : _
-            strSql = strSql & "tipdocide_password_clave " : _
-            strSql = strSql & "FROM " : _
-            strSql = strSql & "tipo_documento_ide " : _
-            strSql = strSql & "WHERE " : _
+            strSql = "SELECT "
+            strSql = strSql & "tipdocide_ruta_clave, "
+            strSql = strSql & "tipdocide_ruta_certificado, "
+            strSql = strSql & "tipdocide_password_clave "
+            strSql = strSql & "FROM "
+            strSql = strSql & "tipo_documento_ide "
+            strSql = strSql & "WHERE "
             strSql = strSql & "tipdoc_id = @tipdoc_id"
             sqlCmd.CommandText = strSql
             ' The command is reused, so the update's parameters are cleared and only @tipdoc_id is

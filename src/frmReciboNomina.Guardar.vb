@@ -57,7 +57,7 @@ Partial Public Class frmReciboNomina
             Sql &= "tipo_documento "
             Sql &= "WHERE "
             Sql &= "tipdoc_id = @tipdoc_id"
-            Cmd.CommandText = (Sql)
+            Cmd.CommandText = Sql
             Try
                 dblFolio = Cmd.ExecuteScalar
             Catch ex As Exception
@@ -69,7 +69,7 @@ Partial Public Class frmReciboNomina
             End Try
             If dblFolio > 0 Then
                 Sql = "SELECT CONVERT([varchar](10),getdate(),(108))"
-                Cmd.CommandText = (Sql)
+                Cmd.CommandText = Sql
                 Try
                     Hora = Cmd.ExecuteScalar()
                 Catch ex As Exception
@@ -117,7 +117,7 @@ Partial Public Class frmReciboNomina
                     Sql &= ",0"
                 End If
                 Sql &= ",'" & NumeroALetra(txtTotalPagar.Text, 1) & "')"
-                Cmd.CommandText = (Sql)
+                Cmd.CommandText = Sql
                 Cmd.Parameters.AddWithValue("@nemp_id", cmbEmpleado.SelectedValue)
                 Cmd.Parameters.AddWithValue("@dias_pagados", txtDiasPagados.Text)
                 Cmd.Parameters.AddWithValue("@concepto", txtConcepto.Text)
@@ -165,7 +165,7 @@ Partial Public Class frmReciboNomina
                             Sql &= "," & fgDes.GetData(i, 5)
                             Sql &= "," & fgDes.GetData(i, 6) & ")"
                         End If
-                        Cmd.CommandText = (Sql)
+                        Cmd.CommandText = Sql
                         Try
                             Cmd.ExecuteScalar()
                         Catch ex As Exception
@@ -189,7 +189,7 @@ Partial Public Class frmReciboNomina
                 Sql &= "tipo_documento "
                 Sql &= "WHERE "
                 Sql &= "tipdoc_id = @tipdoc_id"
-                Cmd.CommandText = (Sql)
+                Cmd.CommandText = Sql
                 If CType(Cmd.ExecuteScalar, Integer) = 1 Then
                     Imprime = True
                 Else
@@ -203,7 +203,7 @@ Partial Public Class frmReciboNomina
                 Sql &= "WHERE "
                 Sql &= "tipdoc_id = @tipdoc_id AND "
                 Sql &= "imp_pc = @pc"
-                Cmd.CommandText = (Sql)
+                Cmd.CommandText = Sql
                 Try
                     RdrAux = Cmd.ExecuteReader
                     If RdrAux.Read Then
@@ -218,7 +218,7 @@ Partial Public Class frmReciboNomina
                     Exit Sub
                 End Try
                 Sql = "SELECT tipdocide_cfdi_prueba FROM tipo_documento_ide WHERE tipdoc_id = @tipdoc_id"
-                Cmd.CommandText = (Sql)
+                Cmd.CommandText = Sql
                 Try
                     If CType(Cmd.ExecuteScalar(), Integer) = 1 Then
                         EsTest = True
@@ -245,7 +245,7 @@ Partial Public Class frmReciboNomina
                 Sql &= "informacion_documento_electronico_namespace_nomina "
                 Sql &= "ORDER BY "
                 Sql &= "idens_id ASC"
-                Cmd.CommandText = (Sql)
+                Cmd.CommandText = Sql
                 Dim prefix As String
                 Dim localname As String
                 Dim namespac As String
@@ -312,7 +312,7 @@ Partial Public Class frmReciboNomina
                 Sql &= "WHERE "
                 Sql &= "tipdoc_id = @tipdoc_id AND "
                 Sql &= "tipdocdir_pc = @pc"
-                Cmd.CommandText = (Sql)
+                Cmd.CommandText = Sql
                 Try
                     CFD_directorio = Cmd.ExecuteScalar()
                 Catch ex As Exception
@@ -329,7 +329,7 @@ Partial Public Class frmReciboNomina
                 Sql &= "tipo_documento_ide "
                 Sql &= "WHERE "
                 Sql &= "tipdoc_id = @tipdoc_id"
-                Cmd.CommandText = (Sql)
+                Cmd.CommandText = Sql
                 Try
                     RdrAux = Cmd.ExecuteReader
                     Do While RdrAux.Read
@@ -430,7 +430,7 @@ Partial Public Class frmReciboNomina
                 Sql &= "informacion_documento_fiscal_domiciliofiscal b "
                 Sql &= "WHERE "
                 Sql &= "a.rs_id = b.rs_id "
-                Cmd.CommandText = (Sql)
+                Cmd.CommandText = Sql
                 Try
                     RdrAux = Cmd.ExecuteReader
                     Do While RdrAux.Read
@@ -563,7 +563,7 @@ Partial Public Class frmReciboNomina
                 Sql &= "nomina_empleado "
                 Sql &= "WHERE "
                 Sql &= "nemp_id = @nemp_id"
-                Cmd.CommandText = (Sql)
+                Cmd.CommandText = Sql
                 Try
                     RdrAux = Cmd.ExecuteReader
                     Do While RdrAux.Read
@@ -1084,7 +1084,7 @@ Partial Public Class frmReciboNomina
                         Sql &= "WHERE "
                         Sql &= "tipdoc_id = @tipdoc_id AND "
                         Sql &= "nrec_folio = " & dblFolio
-                        Cmd.CommandText = (Sql)
+                        Cmd.CommandText = Sql
                         Cmd.Parameters.AddWithValue("@cadena_original", cadenaoriginal)
                         Cmd.Parameters.AddWithValue("@sello", strSelloDigital)
                         Cmd.Parameters.AddWithValue("@sello_sat", selloSAT)
@@ -1115,7 +1115,7 @@ Partial Public Class frmReciboNomina
                         Sql &= "suc_id = '1' AND "
                         Sql &= "tipdoc_id = @tipdoc_id AND "
                         Sql &= "doc_folio = " & dblFolio
-                        Cmd.CommandText = (Sql)
+                        Cmd.CommandText = Sql
                         Try
                             Cmd.ExecuteScalar()
                         Catch ex As Exception
@@ -1131,7 +1131,7 @@ Partial Public Class frmReciboNomina
                         Sql &= "@tipdoc_id, "
                         Sql &= CType(dblFolio, String) & ", "
                         Sql &= "NULL)"
-                        Cmd.CommandText = (Sql)
+                        Cmd.CommandText = Sql
                         Try
                             Cmd.ExecuteScalar()
                             Dim fInfo As System.IO.FileInfo = New System.IO.FileInfo(Application.StartupPath & "\TempXML\QRCode.png")
@@ -1155,7 +1155,7 @@ Partial Public Class frmReciboNomina
                         Sql &= "tipdoc_folio = tipdoc_folio + 1 "
                         Sql &= "WHERE "
                         Sql &= "tipdoc_id = @tipdoc_id"
-                        Cmd.CommandText = (Sql)
+                        Cmd.CommandText = Sql
                         Cmd.ExecuteScalar()
                         txtFolio.Text = dblFolio
                         If Imprime = True Then
@@ -1165,7 +1165,7 @@ Partial Public Class frmReciboNomina
                             Sql &= "tipo_documento "
                             Sql &= "WHERE "
                             Sql &= "tipdoc_id = @tipdoc_id"
-                            Cmd.CommandText = (Sql)
+                            Cmd.CommandText = Sql
                             numcopias = CType(Cmd.ExecuteScalar, Integer)
                         End If
                         Trans.Commit()
